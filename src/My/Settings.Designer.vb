@@ -43,6 +43,87 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public ReadOnly Property IsBeta() As Boolean
+            Get
+                Return CType(Me("IsBeta"),Boolean)
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://share.example/files/{0}")>  _
+        Public Property ServerUrl() As String
+            Get
+                Return CType(Me("ServerUrl"),String)
+            End Get
+            Set
+                Me("ServerUrl") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_APP_ID")>  _
+        Public ReadOnly Property appid() As String
+            Get
+                Return CType(Me("appid"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("YOUR_APP_KEY")>  _
+        Public ReadOnly Property appkey() As String
+            Get
+                Return CType(Me("appkey"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("https://auth.example/service/api/{0}")>  _
+        Public Property AuthUrl() As String
+            Get
+                Return CType(Me("AuthUrl"),String)
+            End Get
+            Set
+                Me("AuthUrl") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://stats.example/service/api/{0}")>  _
+        Public Property StatisticsUrl() As String
+            Get
+                Return CType(Me("StatisticsUrl"),String)
+            End Get
+            Set
+                Me("StatisticsUrl") = value
+            End Set
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://pan.baidu.com/s/1eQBqZqa")>  _
+        Public ReadOnly Property BaiduUrl() As String
+            Get
+                Return CType(Me("BaiduUrl"),String)
+            End Get
+        End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://www.wenjuan.com/s/6JJrIf")>  _
+        Public ReadOnly Property FeedbackUrl() As String
+            Get
+                Return CType(Me("FeedbackUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
