@@ -1468,7 +1468,7 @@ Public Class ThisAddIn
                 Return Fenvolix.Tools.Update.FromJsonFile(TempUpdateJson)
             End If
         Catch ex As Exception
-            Return Fenvolix.Tools.Update.FromJsonString(My.Resources.UpdateJson.ToString)
+            Return Fenvolix.Tools.Update.FromJsonString(System.Text.Encoding.UTF8.GetString(My.Resources.UpdateJson))
         End Try
         Return Nothing
     End Function

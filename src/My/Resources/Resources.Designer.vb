@@ -411,6 +411,12 @@ Namespace My.Resources
             End Get
         End Property
 
+        Public ReadOnly Property LabelPng() As String
+            Get
+                Return ResourceManager.GetString("LabelPng", resourceCulture)
+            End Get
+        End Property
+
         Public ReadOnly Property LicenseMahAppsMetro() As String
             Get
                 Return ResourceManager.GetString("LicenseMahAppsMetro", resourceCulture)
@@ -4353,6 +4359,24 @@ Namespace My.Resources
             End Get
         End Property
 
+        Public ReadOnly Property TextNoSlidesAreSelected() As String
+            Get
+                Return ResourceManager.GetString("TextNoSlidesAreSelected", resourceCulture)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextPleaseWait() As String
+            Get
+                Return ResourceManager.GetString("TextPleaseWait", resourceCulture)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextPositingSelectedPictures() As String
+            Get
+                Return ResourceManager.GetString("TextPositingSelectedPictures", resourceCulture)
+            End Get
+        End Property
+
         Public ReadOnly Property TextPrevious() As String
             Get
                 Return ResourceManager.GetString("TextPrevious", resourceCulture)
@@ -4404,6 +4428,12 @@ Namespace My.Resources
         Public ReadOnly Property TextSwitchTopmost() As String
             Get
                 Return ResourceManager.GetString("TextSwitchTopmost", resourceCulture)
+            End Get
+        End Property
+
+        Public ReadOnly Property TextWarning() As String
+            Get
+                Return ResourceManager.GetString("TextWarning", resourceCulture)
             End Get
         End Property
 
