@@ -34,6 +34,12 @@ Public Enum ParameterType
     message = 3
 End Enum
 
+Public Enum PasteShapeMode
+    Paste = 0
+    Duplicate = 1
+    CopyEntireSlide = 2
+End Enum
+
 Public Enum TutorialType
     all = 0
     person = 1

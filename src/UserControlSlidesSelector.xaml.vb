@@ -33,6 +33,18 @@ DependencyProperty.Register("SlideRangeText", GetType(String), GetType(UserContr
     End Property
 
 
+    ' The selected slides as a list; empty when the selector gives no range
+    Public ReadOnly Property SelectedSlides() As List(Of PowerPointApi.Slide)
+        Get
+            Dim range As PowerPointApi.SlideRange = SlideRange
+            If range Is Nothing Then Return New List(Of PowerPointApi.Slide)
+            Return range.Cast(Of PowerPointApi.Slide).ToList
+        End Get
+    End Property
+
+    ' How shapes are put onto each selected slide
+    Public Property PasteShapeMode As PasteShapeMode = PasteShapeMode.Paste
+
     ' Get SlideRange based on selector values
     Public Function GetSlideRange(Wnd As PowerPointApi.DocumentWindow) As PowerPointApi.SlideRange
 
