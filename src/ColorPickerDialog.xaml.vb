@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 Partial Public Class ColorPickerDialog
 
 #Region "Variables locales"
-    Dim LockOrPickTimer As DispatcherTimer
+    Dim WithEvents LockOrPickTimer As New DispatcherTimer With {.Interval = TimeSpan.FromMilliseconds(50)}
     Dim ESCHotKey As GlobalHotkeys
     Private m_color As System.Windows.Media.Color = New System.Windows.Media.Color
     Private m_StartingColor As System.Windows.Media.Color = New System.Windows.Media.Color
@@ -62,9 +62,10 @@ Partial Public Class ColorPickerDialog
         Const HOTKEY_ID_ESC = 100
         ESCHotKey = New GlobalHotkeys(Me)
         ESCHotKey.RegisterGlobalHotKey(System.Windows.Forms.Keys.Escape, GlobalHotkeys.MOD_NONE, HOTKEY_ID_ESC)
+        Interop.HwndSource.FromHwnd(New Interop.WindowInteropHelper(Me).Handle).AddHook(AddressOf MainWindowProc)
 
     End Sub
-    Private Sub LockOrPickTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LockOrPickTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles LockOrPickTimer.Tick
 
         Dim p1 As System.Drawing.Point = System.Windows.Forms.Cursor.Position
         ' Half the preview size, so 128x128 gives a 64x64 capture that the preview stretches back

@@ -10,13 +10,31 @@ Public Class ColorPickerWindow
 
     Private WithEvents PickTimer As New DispatcherTimer With {.Interval = TimeSpan.FromMilliseconds(50)}
     Private PickedColor As Media.Color = Media.Colors.White
+    ' Esc stops picking, so the pointer stays on the chosen colour instead of moving to Stop.
+    Private EscHotKey As GlobalHotkeys
+    Private Const HOTKEY_ID_ESC = 100
+
+    Private Sub MetroWindowColorPicker_SourceInitialized(sender As Object, e As EventArgs) Handles Me.SourceInitialized
+        EscHotKey = New GlobalHotkeys(Me)
+        Interop.HwndSource.FromHwnd(New Interop.WindowInteropHelper(Me).Handle).AddHook(AddressOf WindowProc)
+    End Sub
+
+    Private Function WindowProc(hwnd As IntPtr, msg As Integer, wParam As IntPtr, lParam As IntPtr, ByRef handled As Boolean) As IntPtr
+        If msg = GlobalHotkeys.WM_HOTKEY AndAlso PickTimer.IsEnabled Then
+            ButtonPick_Click(ButtonPick, Nothing)
+            handled = True
+        End If
+        Return IntPtr.Zero
+    End Function
 
     Private Sub ButtonPick_Click(sender As Object, e As RoutedEventArgs) Handles ButtonPick.Click
         If PickTimer.IsEnabled Then
             PickTimer.Stop()
+            EscHotKey.UnregisterGlobalHotKey()
             ButtonPick.Content = My.Resources.MetroWindowColorPickerPick
         Else
             PickTimer.Start()
+            EscHotKey.RegisterGlobalHotKey(Forms.Keys.Escape, GlobalHotkeys.MOD_NONE, HOTKEY_ID_ESC)
             ButtonPick.Content = My.Resources.MetroWindowColorPickerStop
         End If
     End Sub
@@ -41,7 +59,7 @@ Public Class ColorPickerWindow
                 End If
             Next
         Catch ex As Exception
-            MsgBox(My.Resources.ErrorNoSomeSelectedShapes, MsgBoxStyle.Information, ThisAddIn.APP_NAME)
+            MsgBox(My.Resources.ErrorNoOneSelectedShape, MsgBoxStyle.Information, ThisAddIn.APP_NAME)
         End Try
     End Sub
 
@@ -51,6 +69,7 @@ Public Class ColorPickerWindow
 
     Private Sub MetroWindowColorPicker_Closed(sender As Object, e As EventArgs) Handles Me.Closed
         PickTimer.Stop()
+        EscHotKey.UnregisterGlobalHotKey()
         ThisAddIn.ToggleButtonColorPickerPressed = False
         ThisAddIn.RibbonUI.InvalidateControl("RibbonButtonColorPicker")
     End Sub

@@ -172,12 +172,8 @@ Partial Public Class ColorLabWindow
         LastSelectedItem = ListBoxColorSchemes.SelectedItem
         SelectedIndex = ListBoxColorSchemes.SelectedIndex
 
-        ProgressDialogController = Await DialogCoordinator.Instance.ShowProgressAsync(Me, "从 Web 下载颜色主题库", "正在尝试从以下位置下载最新的颜色主题库")
-
         ' 将从互联网上下载到的所有颜色主题
-        ColorSchemesCollection.Clear()
-
-        Await ProgressDialogController.CloseAsync()
+        Await LoadStuffOnline()
 
         ' 重新选中上一次的颜色
         If LastSelectedItem IsNot Nothing Then SelectedIndex = 0
@@ -290,13 +286,13 @@ Partial Public Class ColorLabWindow
 
 #Region "应用颜色主题到全部幻灯片"
     Private Sub ApplyAllSlides_Click(sender As Object, e As RoutedEventArgs)
-        ApplyAllSlides()
+        ApplyAllSlides(DirectCast(sender, Button).DataContext)
     End Sub
 #End Region
 
 #Region "应用颜色主题到图片幻灯片中"
     Private Sub ApplySelectedSlides_Click(sender As Object, e As RoutedEventArgs)
-        ApplySelectedSlides()
+        ApplySelectedSlides(DirectCast(sender, Button).DataContext)
     End Sub
 #End Region
 
@@ -370,7 +366,7 @@ Partial Public Class ColorLabWindow
         Dim Result = Await DialogCoordinator.Instance.ShowMessageAsync(Me, "确定要删除该颜色主题吗？", $"将颜色主题 ""{CurrentOriginColorSchemes.Name}"" 放入回收站。", MessageDialogStyle.AffirmativeAndNegative)
         If Result = MessageDialogResult.Negative Then Exit Sub
 
-        File.Delete(CurrentOriginColorSchemes.TempFilePath)
+        File.Delete(CurrentOriginColorSchemes.FilePath)
         ColorSchemesCollection.Remove(CurrentOriginColorSchemes)
     End Sub
 #End Region

@@ -33,6 +33,7 @@ Public Class PowerPointColorScheme
 		End Get
 		Set(value As Color)
 			m_Color = value
+			Hex = Mid(value.ToString, 4)
 			RaisePropertyChanged("Color")
 		End Set
 	End Property
@@ -55,9 +56,9 @@ Public Class PowerPointColorScheme
 	''' <returns>PowerPointカラースキーマインスタンス</returns>
 	''' <remarks></remarks>
 	Public Shared Function FromNew(ByVal index As MsoThemeColorSchemeIndex, ByVal color As Color) As PowerPointColorScheme
-		' m_Color is set directly, so no PropertyChanged is raised. Hex is derived only here.
+		' m_Color is set directly, so no PropertyChanged is raised; Hex is derived here as the Color setter does.
 		' A WPF Color prints as "#AARRGGBB", so Mid from position 4 drops "#" and the alpha:
-		' "#FF1E90FF" gives "1E90FF". The Color setter does not touch Hex.
+		' "#FF1E90FF" gives "1E90FF".
 		Return New PowerPointColorScheme With {.Index = index,
 											   .m_Color = color,
 											   .Hex = Mid(color.ToString, 4)}

@@ -73,7 +73,7 @@ Partial Public Class ColorLabWindow
     ''' Online JSON Color Scheme DataBase, populated into ColorSchemesCollection
     ''' </summary>
     ''' <remarks></remarks>
-    Private Async Sub LoadStuffOnline()
+    Private Async Function LoadStuffOnline() As Task
         ' This removes the previous download. Errors are ignored so the progress dialog still
         ' opens.
         Try
@@ -115,7 +115,7 @@ Partial Public Class ColorLabWindow
         If updateError IsNot Nothing Then
             Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", updateError.Message, MessageDialogStyle.Affirmative, Nothing)
         End If
-    End Sub
+    End Function
 
 #End Region
 
