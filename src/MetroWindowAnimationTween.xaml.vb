@@ -370,6 +370,7 @@ Public Class TweenWindow
         bolText = oSh1.HasTextFrame And oSh2.HasTextFrame And
             oSh1.TextFrame.TextRange.Text <> "" And oSh2.TextFrame.TextRange.Text <> ""
         bolShadow = oSh1.Shadow.Visible And oSh2.Shadow.Visible
+        bolGlow = oSh1.Glow.Radius > 0 And oSh2.Glow.Radius > 0
 
         bolReflection = (oSh1.Reflection.Type <> MsoReflectionType.msoReflectionTypeNone) And
             (oSh2.Reflection.Type <> MsoReflectionType.msoReflectionTypeNone)
