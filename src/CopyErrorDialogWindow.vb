@@ -1,7 +1,7 @@
 Imports MahApps.Metro.Controls
 Imports MahApps.Metro.Controls.Dialogs
 
-Public Class CopyErrorDialogWindow
+Partial Public Class CopyErrorDialogWindow
     Inherits MetroWindow
 
     Private Async Sub ShowCopyError(ex As Exception)

@@ -10,7 +10,7 @@ Partial Public Class CropPictureWindow
     ''' Settings are saved before any shape is processed, so they are kept even if the run is
     ''' cancelled or fails.
     ''' </summary>
-    Private Async Sub ButtonExcute_Click(sender As Object, e As RoutedEventArgs)
+    Private Async Sub ButtonExcute_Click(sender As Object, e As RoutedEventArgs) Handles ButtonCrop.Click
         Dim c As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextProcessing, True)
 
         Dim s As String = NumericUpDownHeight.Value

@@ -43,7 +43,7 @@ Partial Public Class CropPictureWindow
 
     End Sub
 
-    Private Async Sub ButtonCrop_Click(sender As Object, e As RoutedEventArgs) Handles ButtonCrop.Click
+    Private Async Sub ButtonCrop_Click(sender As Object, e As RoutedEventArgs)
         Dim controller = Await Me.ShowProgressAsync(My.Resources.Resources.TextPositingSelectedPictures, "")
         With controller
             .Minimum = 0

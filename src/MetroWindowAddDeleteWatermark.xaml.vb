@@ -10,7 +10,7 @@ Public Class AddDeleteWatermarkWindow
 
 #Region "常量/变量定义"
 
-    Private Const ClipboardShapeFormat As String = "Art:GVML Clipboard"
+    Private Const ClipboardShapeFormat As String = "Art::GVML ClipFormat"
     Private Const ClipboardImageFormat = "PNG"
     Private Const WatermarkTag As String = "Fenvolix Tools Watermark"
     Private Const TaskDelayMilisecond As Integer = 10
@@ -67,7 +67,7 @@ Public Class AddDeleteWatermarkWindow
         usedShapes.Copy()
         Do
             usedShapesCilpboard = Clipboard.GetDataObject
-        Loop Until usedShapesCilpboard.GetData(ClipboardShapeFormat) Is Nothing
+        Loop Until usedShapesCilpboard.GetData(ClipboardShapeFormat) IsNot Nothing
 
         UsedShapesIsNullGrid.Visibility = Visibility.Hidden
         ' The PNG rendering that the copy places on the clipboard is used as the preview image.
@@ -139,8 +139,7 @@ Public Class AddDeleteWatermarkWindow
     End Sub
 
     ''' <summary>
-    ''' The delay yields to the UI thread between slides. ButtonOK_Click does not await this, so it
-    ''' returns before the loop ends.
+    ''' The delay yields to the UI thread between slides.
     ''' </summary>
     Private Async Sub AddUsedShapesToSlides()
         Dim targetSlides As List(Of Slide) = SlidesSelector.SelectedSlides
@@ -152,7 +151,7 @@ Public Class AddDeleteWatermarkWindow
                 Case PasteShapeMode.Paste
                     sld.Shapes.Paste()
                 Case PasteShapeMode.Duplicate
-                    sld.Shapes.Append(usedShapes)
+                    sld.Shapes.Paste()
                 Case PasteShapeMode.CopyEntireSlide
             End Select
             Await Task.Delay(TaskDelayMilisecond)
@@ -189,9 +188,9 @@ Public Class AddDeleteWatermarkWindow
     Private Sub ButtonOK_Click(sender As Object, e As RoutedEventArgs) Handles ButtonOK.Click
         App.StartNewUndoEntry()
         If RadAddWatermark.IsChecked Then
-            AddUsedShapesToSlides()
+            AddWatermark()
         Else
-            DeleteTagShapesInSlides()
+            DeleteWatermark()
         End If
     End Sub
 
@@ -199,7 +198,8 @@ Public Class AddDeleteWatermarkWindow
         Close()
     End Sub
 
-    Private Sub NoUsedShapeError()
+    Private Async Sub NoUsedShapeError()
+        Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", My.Resources.ErrorNoOneSelectedShape, MessageDialogStyle.Affirmative, metroDialogSettings)
     End Sub
 
 #End Region

@@ -49,7 +49,7 @@ Public Class AdjustmentEditorWindow
     Private Sub ResetAdjustments(ByVal targetShapes As ShapeRange)
         For Each sp As Shape In targetShapes
             Dim p As MsoAutoShapeType = sp.AutoShapeType
-            Dim v As Adjustments = sp.Adjustments
+            Dim v As NetOffice.PowerPointApi.Adjustments = sp.Adjustments
 
             ' For any type other than -2, defaults come from a throwaway shape of the same type
             ' added with zero size. They are copied item by item, and the throwaway shape is
@@ -58,7 +58,7 @@ Public Class AdjustmentEditorWindow
                 Dim i As Integer
                 Dim spnew As Shape = sp.Parent.Shapes _
                         .AddShape(p, 0, 0, 0, 0)
-                Dim vv As Adjustments = spnew.Adjustments
+                Dim vv As NetOffice.PowerPointApi.Adjustments = spnew.Adjustments
 
                 For i = 1 To v.Count
                     v.Item(i) = vv.Item(i)

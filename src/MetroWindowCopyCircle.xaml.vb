@@ -102,7 +102,7 @@ Partial Public Class CopyCircleWindow
                 RefreshPositions()
             End If
         Catch ex As Exception
-            NoSelectedShape(ex)
+            ShowCopyError(ex)
         End Try
     End Sub
     Private Sub numStartAngle_Change() Handles NumStartAngle.ValueChanged, SliderStartAngle.ValueChanged

@@ -6,7 +6,7 @@ Imports MahApps.Metro.Controls.Dialogs
 Imports NetOffice.PowerPointApi
 Imports System.ComponentModel
 
-Public Class CopyErrorDialogWindow
+Partial Public Class CopyErrorDialogWindow
     Inherits MahApps.Metro.Controls.MetroWindow
 
     Dim horizontialCopyCount As Integer = 1
