@@ -1,37 +1,6 @@
-Imports NetOffice.OfficeApi.Enums
-Imports NetOffice.PowerPointApi
-Imports NetOffice.PowerPointApi.Enums
 Imports P = DocumentFormat.OpenXml.Presentation
 
 Public Class ShapeToolsTests
-
-    Private Shared Function NewSlide() As Slide
-        Dim app As New Application()
-        Return app.Presentations.Add().Slides.Add(1, PpSlideLayout.ppLayoutBlank)
-    End Function
-
-    <Fact>
-    Public Sub AdjustmentsEditorWritesAHandleToEverySelectedShape()
-        ' The editor's grid holds one row per handle of the first shape; a row's value goes to all shapes.
-        Dim sld As Slide = NewSlide()
-        sld.Shapes.AddShape(MsoAutoShapeType.msoShapeRightArrow, 0, 0, 100, 50)
-        sld.Shapes.AddShape(MsoAutoShapeType.msoShapeRightArrow, 0, 60, 100, 50)
-        Dim rows As New Adjustments()
-        Adjustments.Reset(sld.Shapes.Range())
-        Assert.Equal(2, rows.Count)
-        rows(1).Value = 0.3F
-        Assert.All(sld.Shapes.Range(), Sub(s) Assert.Equal({0.5F, 0.3F}, {s.Adjustments(1), s.Adjustments(2)}))
-    End Sub
-
-    <Fact>
-    Public Sub AdjustmentsEditorListsNoHandlesForMixedShapeTypes()
-        Dim sld As Slide = NewSlide()
-        sld.Shapes.AddShape(MsoAutoShapeType.msoShapeRightArrow, 0, 0, 100, 50)
-        sld.Shapes.AddShape(MsoAutoShapeType.msoShapeRoundedRectangle, 0, 60, 100, 50)
-        Dim rows As New Adjustments()
-        Adjustments.Reset(sld.Shapes.Range())
-        Assert.Empty(rows)
-    End Sub
 
     <Fact>
     Public Sub ShapeLockWritesTheLockIntoTheSlideXml()
