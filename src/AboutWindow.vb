@@ -36,39 +36,4 @@ Partial Public Class AboutWindow
         End If
     End Sub
 
-    Private Async Sub ButtonUpdate_Click(sender As Object, e As RoutedEventArgs)
-        If ThisAddIn.Update IsNot Nothing And ThisAddIn.NeedUpdate Then
-            Dim sbtBeforeUpdate As Storyboard = CType(Me.Resources("BeforeUpdateStoryboard"), Storyboard)
-            sbtBeforeUpdate.Begin()
-            Try
-                If CheckMD5() Then
-                    ButtonUpdate.Content = My.Resources.MetroWindowAboutUpdateStartUpdate
-                    Dim sbt As Storyboard = CType(Me.Resources("UpdatingStoryboard"), Storyboard)
-                    sbt.Begin()
-                    Return
-                End If
-                File.Delete(downloadFilePath)
-                If Not Directory.Exists(ThisAddIn.TempFolder) Then
-                    Directory.CreateDirectory(ThisAddIn.TempFolder)
-
-                End If
-            Catch ex As Exception
-
-            End Try
-            Dim sbtStartUpdateInfo As Storyboard = CType(Me.Resources("StartUpdateInfoStoryboard"), Storyboard)
-            sbtStartUpdateInfo.Begin()
-
-            Await _webClient.DownloadFileTaskAsync(ThisAddIn.Update.DownloadUrl, downloadFilePath)
-            ButtonUpdate.Content = My.Resources.MetroWindowAboutUpdateCheckMD5
-            If CheckMD5() Then
-                ButtonUpdate.Content = My.Resources.MetroWindowAboutUpdateStartUpdate
-            Else
-                Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", My.Resources.MetroWindowAboutUpdateMD5NotSame, MessageDialogStyle.Affirmative, settings)
-                ButtonUpdate.Content = My.Resources.MetroWindowAboutUpdateReDownload
-            End If
-        Else
-            CheckUpdate()
-        End If
-    End Sub
-
 End Class

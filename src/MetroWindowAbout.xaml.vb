@@ -136,11 +136,9 @@ Public Class AboutWindow
         ResizeToSmallWindow()
     End Sub
 
-    Private Async Sub CheckUpdate()
+    Private Sub CheckUpdate()
 
-        ThisAddIn.Update = Await UpdateCheck.GetUpdate(My.Settings.UpdateUrl, ThisAddIn.CurVersion)
-
-        Call GenerateUpdateStatus()
+        AboutPaneControl_Loaded(Me, New RoutedEventArgs)
 
     End Sub
 
@@ -191,7 +189,7 @@ Public Class AboutWindow
         Select Case ButtonUpdate.Content
             Case MetroWindowAboutUpdateRecheckUpdate
                 CheckUpdate()
-            Case MetroWindowAboutDownloadUpdate
+            Case MetroWindowAboutDownloadUpdate, MetroWindowAboutUpdateReDownload
                 DownloadUpdate()
             Case MetroWindowAboutUpdateStartUpdate
                 StartUpdate()
@@ -205,13 +203,21 @@ Public Class AboutWindow
             Exit Sub
         End If
 
-        Dim dataContext As Tuple(Of Uri, String) = New Tuple(Of Uri, String)(New Uri(ThisAddIn.Update.Url), downloadFilePath)
+        Dim dataContext As Tuple(Of Uri, String) = New Tuple(Of Uri, String)(New Uri(New Uri(ThisAddIn.UPDATE_JSON_URL), ThisAddIn.Update.DownloadUrl), downloadFilePath)
 
         Try
             Await _webClient.DownloadFileTaskAsync(dataContext.Item1, dataContext.Item2)
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
         End Try
+
+        ButtonUpdate.Content = MetroWindowAboutUpdateCheckMD5
+        If CheckMD5() Then
+            ButtonUpdate.Content = MetroWindowAboutUpdateStartUpdate
+        Else
+            Await Dialogs.DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", MetroWindowAboutUpdateMD5NotSame, Dialogs.MessageDialogStyle.Affirmative, settings)
+            ButtonUpdate.Content = MetroWindowAboutUpdateReDownload
+        End If
 
     End Sub
 

@@ -13,7 +13,7 @@ Public Class SettingsWindow
 
         ' CBool reads back the "True"/"False" text written by ButtonOK_Click; any other stored
         ' text throws.
-        chkCheckUpdate.IsChecked = CBool(GetSetting("Fenvolix Tools", "Fenvolix Tools", "CheckUpdateStart", "False"))
+        chkCheckUpdate.IsChecked = CBool(GetSetting("Fenvolix Tools", "Fenvolix Tools", "CheckUpdateStart", "True"))
         chkShowWelcome.IsChecked = CBool(GetSetting("Fenvolix Tools", "Fenvolix Tools", "ShowWelcome", "True"))
     End Sub
 
