@@ -20,8 +20,14 @@ Public Class ContentServerTests
             Loop
             Dim root = "http://127.0.0.1:" & port & "/"
             Dim path = IO.Path.GetTempFileName()
-            Assert.True(Fenvolix.Tools.WebDownloader.DownloadFile(root & "files/update.json", path))
-            Assert.False(String.IsNullOrEmpty(Fenvolix.Tools.Update.FromJsonFile(path).Version))
+            ' The About window's update job: the feed, then its DownloadUrl (resolved against the feed's URL), then the MD5 check.
+            Dim feedUrl = root & "files/update.json"
+            Assert.True(Fenvolix.Tools.WebDownloader.DownloadFile(feedUrl, path))
+            Dim update = Fenvolix.Tools.Update.FromJsonFile(path)
+            Assert.True(Fenvolix.Tools.WebDownloader.DownloadFile(New Uri(New Uri(feedUrl), update.DownloadUrl).ToString(), path))
+            Using setup = File.OpenRead(path)
+                Assert.Equal(update.MD5, Fenvolix.Tools.MD5Hash.GenerateMD5FromBytes(setup))
+            End Using
 
             Dim login = "{""cmds"":[{""cmd"":""login""}]}"
             Dim answer = Fenvolix.Tools.SessionLoginResult.FromJsonString(Fenvolix.Tools.JsonApi.api_request(root & "api/session.json", login, "key"))
