@@ -6,8 +6,8 @@ Partial Public Class ExportImagesWindow
     Private app_Sec As String = "ExportImages"
     Private App As NetOffice.PowerPointApi.Application = NetOffice.PowerPointApi.Application.GetActiveInstance
     Private Async Sub ButtonSave_Click(sender As Object, e As RoutedEventArgs) Handles ButtonSave.Click
-        Dim saveSlides As Slides = SlidesSelector.GetSlides
-        If saveSlides Is Nothing Then
+        Dim saveSlides As List(Of Slide) = SlidesSelector.SelectedSlides
+        If saveSlides.Count = 0 Then
             Dim settings As New MetroDialogSettings
             With settings
                 .ColorScheme = MetroDialogColorScheme.Accented
@@ -32,6 +32,7 @@ Partial Public Class ExportImagesWindow
             .Minimum = 0
             .Maximum = SlidesSelector.SelectedSlides.Count
             .SetProgress(0)
+            Dim exported As Integer = 0
             For Each slide As Slide In saveSlides
                 .SetMessage($"{slide.SlideIndex.ToString("D2")}/{SlidesSelector.SelectedSlides.Count.ToString("D2")}")
 
@@ -39,7 +40,8 @@ Partial Public Class ExportImagesWindow
                 ' The file name comes from SlideID, which stays with the slide when slides are
                 ' reordered, so exporting the same slide again overwrites its temp file.
                 slide.Export(IO.Path.GetTempPath & tempName, My.Resources.Resources.LabelPng, numWidth.Value)
-                .SetProgress(slide.SlideIndex)
+                exported += 1
+                .SetProgress(exported)
             Next
             .SetMessage(My.Resources.Resources.TextDone)
             Await controller.CloseAsync()

@@ -26,3 +26,18 @@ Public Class MemoryImageHandler
         Return bmp
     End Function
 End Class
+
+''' <summary>
+''' Shows a base64 image, such as a Tutorial's, through MemoryImageHandler. 将 base64 图像显示为 BitmapImage
+''' </summary>
+Public Class Base64ImageConverter
+    Implements System.Windows.Data.IValueConverter
+
+    Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.Convert
+        Return MemoryImageHandler.GetBitmapImageFormMemoryStream(New MemoryStream(System.Convert.FromBase64String(value)))
+    End Function
+
+    Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements System.Windows.Data.IValueConverter.ConvertBack
+        Throw New NotSupportedException()
+    End Function
+End Class

@@ -81,7 +81,8 @@ Public Class ExportVideoWindow
                     CheckBoxUseTimingsAndNarrations.IsChecked,
                     NumDefaultSlideDuration.Value,
                     Val(ComboBoxVertResolution.Text),
-                    Val(ComboBoxFramesPerSecond.Text))
+                    Val(ComboBoxFramesPerSecond.Text),
+                    SliderQuality.Value)
 
                 Me.Close()
             End If

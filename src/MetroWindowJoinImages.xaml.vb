@@ -44,11 +44,19 @@ Partial Public Class JoinImagesWindow
 
     Private Async Sub MetroWindowJoinImages_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
         NumHoriCount.Maximum = 1
-
-
+        Settings = JoinImagesSetting.DefaultSetting()
+        ' The joined image is written beside the exported slides, so closing deletes both.
+        PreviewHandler = JoinImageInfo.Create(Settings.TempImagesFolder)
+        dialogSettings = New MetroDialogSettings With {.AffirmativeButtonText = My.Resources.TextAffirmative}
+        RefreshGirdPreview()
+        DataContext = Settings
+        TabItemPreview.DataContext = PreviewHandler
+        ' Activated comes before Loaded, so it is attached once the settings exist.
+        AddHandler Activated, AddressOf MetroWindowJoinImages_Activated
     End Sub
 
     Private Async Sub ButtonSave_Click(sender As Object, e As RoutedEventArgs) Handles ButtonSave.Click
+        JoinImages_ContentRendered(sender, e)
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As RoutedEventArgs) Handles ButtonExit1.Click, ButtonExit2.Click
@@ -67,6 +75,10 @@ Partial Public Class JoinImagesWindow
     End Sub
 
     Private Async Sub RefreshImage()
+        ' The scale is a percentage of the joined image's width.
+        PreviewHandler.ImageWidth = CInt(PreviewHandler.OriginImageWidth * SliderScale.Value / 100)
+        PreviewHandler.ImageQuality = CInt(SliderQuality.Value)
+        LoadPreview()
     End Sub
 
     Private Sub ExportImages()
@@ -111,9 +123,7 @@ Partial Public Class JoinImagesWindow
 
     Private Async Sub ButtonNext_Click(sender As Object, e As RoutedEventArgs) Handles ButtonNext.Click
 
-        ExportImages()
-
-        TabItemPreview.IsSelected = True
+        ExportAndJoin()
 
     End Sub
 
@@ -223,7 +233,9 @@ Partial Public Class JoinImagesWindow
     Private Sub scrollViewer_PreviewMouseWheel(sender As Object, e As Input.MouseWheelEventArgs) Handles ScrollViewer.PreviewMouseWheel
     End Sub
 
-    Private Sub numHoriCount_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double?))
+    Private Sub numHoriCount_ValueChanged(sender As Object, e As RoutedPropertyChangedEventArgs(Of Double?)) Handles NumHoriCount.ValueChanged
+        ' The binding updates HorizontalCount only after this event, so the new count is taken here.
+        Settings.HorizontalCount = e.NewValue.GetValueOrDefault(Settings.HorizontalCount)
         RefreshGirdPreview()
 
     End Sub

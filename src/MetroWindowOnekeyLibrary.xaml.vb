@@ -111,7 +111,7 @@ Public Class OnekeyLibraryWindow
     End Sub
 
     Private Async Sub ButtonOK_Click(sender As Object, e As RoutedEventArgs) Handles ButtonApply.Click
-
+        CheckBoxBirdSlideAndWhitespacerClick(sender, e)
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As RoutedEventArgs) Handles ButtonExit.Click

@@ -10,11 +10,32 @@ Imports NETP = NetOffice.PowerPointApi
 Partial Public Class StyleConnectWindow
 
     Private Tutorials As New Tutorials
-    Private TutorialsCollectionView As System.Windows.Data.ListCollectionView
+    Private TutorialsCollectionView As New System.Windows.Data.ListCollectionView(Tutorials)
     Private ProgressDialogController As ProgressDialogController
 
     Private Async Sub MetroWindowTutorial_Loaded(sender As Object, e As RoutedEventArgs) Handles MyBase.Loaded
+        ListBoxAll.ItemsSource = TutorialsCollectionView
+        Dim loadError As Exception = Nothing
+        ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.MetroWindowTutorialsUpdating, False, Nothing)
+        ' This yields so the progress dialog can render before the download call below runs.
+        Await Task.Delay(100)
 
+        Try
+            If WebDownloader.DownloadFile(ThisAddIn.TUTORIALS_JSON_URL, ThisAddIn.TempTutorialsJson) Then
+                ' The view follows the collection, so the catalogue is added to it in place.
+                For Each item As Tutorial In Tutorials.FromJson(ThisAddIn.TempTutorialsJson)
+                    Tutorials.Add(item)
+                Next
+            End If
+        Catch ex As Exception
+            loadError = ex
+        End Try
+
+        Await ProgressDialogController.CloseAsync()
+
+        If loadError IsNot Nothing Then
+            Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", loadError.Message, MessageDialogStyle.Affirmative, Nothing)
+        End If
     End Sub
     Private Sub TextBoxCoupon_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
         Dim tx As TextBox = TryCast(sender, TextBox)
