@@ -11,7 +11,7 @@ Public Class ContentServerTests
         probe.Start()
         Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
         probe.Stop()
-        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ContentServer.exe")
+        Dim exe = Path.Combine(Path.GetDirectoryName(GetType(ContentServerTests).Assembly.Location), "ContentServer.exe")
         Dim onMono = Type.GetType("Mono.Runtime") IsNot Nothing
         Dim start As New ProcessStartInfo(If(onMono, "mono", exe), If(onMono, """" & exe & """ ", "") & port & " key 60") With {
             .UseShellExecute = False, .RedirectStandardInput = True, .RedirectStandardOutput = True}

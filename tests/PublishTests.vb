@@ -3,9 +3,8 @@ Imports Fenvolix.Tools
 
 Public Class PublishTests
 
-    ''' <summary>The content server's catalogue, found from where the test assembly is built (tests/bin/Debug/net48).</summary>
-    Private Shared ReadOnly TutorialJson As String = Path.Combine(Path.GetDirectoryName(New Uri(GetType(PublishTests).Assembly.CodeBase).LocalPath),
-        "..", "..", "..", "..", "stubs", "ContentServer", "files", "tutorial.json")
+    ''' <summary>The content server's catalogue, copied beside the test assembly with the server.</summary>
+    Private Shared ReadOnly TutorialJson As String = Path.Combine(Path.GetDirectoryName(GetType(PublishTests).Assembly.Location), "files", "tutorial.json")
 
     <Fact>
     Public Sub Tutorials_FromJsonReadsTheContentServersCatalogue()
