@@ -34,7 +34,7 @@ Module Program
             shp.Select(MsoTriState.msoFalse)
         Next
 
-        ' The add-in, as PowerPoint creates it: by its ProgId (registered by regasm on Windows; here from the loaded assembly).
+        ' The add-in, as PowerPoint creates it: by its ProgId, from the assembly beside this program.
         Dim addInAssembly As Assembly = Assembly.Load("Fenvolix.Tools")
         If server IsNot Nothing Then
             Dim settings = CType(addInAssembly.GetType("Fenvolix.Tools.My.MySettings").GetProperty("Default").GetValue(Nothing), Configuration.ApplicationSettingsBase)
@@ -79,6 +79,23 @@ Module Program
         host.OnBeginShutdown(custom)
         host.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, custom)
         Return 0
+    End Function
+
+    ''' <summary>Stands in for COM's activation by ProgId: creates the loaded class whose ProgId attribute is progId.</summary>
+    Private Function CreateObject(progId As String) As Object
+        For Each asm As Assembly In AppDomain.CurrentDomain.GetAssemblies()
+            Dim types As Type()
+            Try
+                types = asm.GetTypes()
+            Catch ex As ReflectionTypeLoadException
+                types = ex.Types.Where(Function(t) t IsNot Nothing).ToArray()
+            End Try
+            For Each t As Type In types
+                Dim attr = t.GetCustomAttribute(Of Runtime.InteropServices.ProgIdAttribute)()
+                If attr IsNot Nothing AndAlso attr.Value = progId Then Return Activator.CreateInstance(t)
+            Next
+        Next
+        Throw New TypeLoadException("No class has the ProgId " & progId)
     End Function
 
     Private Sub Report(pres As Presentation, title As String)
