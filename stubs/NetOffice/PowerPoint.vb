@@ -844,10 +844,6 @@ Namespace NetOffice.PowerPointApi
             Return Place(New Shape(MsoShapeType.msoAutoShape, Type, Left, Top, Width, Height))
         End Function
 
-        Public Function AddTextbox(Orientation As Integer, Left As Single, Top As Single, Width As Single, Height As Single) As Shape
-            Return Place(New Shape(MsoShapeType.msoTextBox, MsoAutoShapeType.msoShapeRectangle, Left, Top, Width, Height))
-        End Function
-
         ''' <summary>Adds the picture at its own size (pixels at the file's resolution) unless Width and Height are given.</summary>
         Public Function AddPicture(FileName As String, LinkToFile As MsoTriState, SaveWithDocument As MsoTriState, Left As Single, Top As Single, Optional Width As Single = -1, Optional Height As Single = -1) As Shape
             Dim w, h As Single
@@ -864,12 +860,6 @@ Namespace NetOffice.PowerPointApi
             pic._originalHeight = h
             pic.LockAspectRatio = MsoTriState.msoTrue
             Return Place(pic)
-        End Function
-
-        Public Function AddTable(NumRows As Integer, NumColumns As Integer, Optional Left As Single = 0, Optional Top As Single = 0, Optional Width As Single = 400, Optional Height As Single = 100) As Shape
-            Dim table As New Shape(MsoShapeType.msoTable, MsoAutoShapeType.msoShapeMixed, Left, Top, Width, Height)
-            table._table = New Table(NumRows, NumColumns)
-            Return Place(table)
         End Function
 
         ''' <summary>All shapes, one (index or name) or several (an array of them).</summary>
@@ -1526,16 +1516,6 @@ Namespace NetOffice.PowerPointApi
 
     Public Class Table
         Inherits COMObject
-
-        Friend Sub New(rows As Integer, columns As Integer)
-            For r As Integer = 1 To rows
-                Dim row As New Row()
-                For c As Integer = 1 To columns
-                    row.Cells.Items.Add(New Cell())
-                Next
-                Me.Rows.Items.Add(row)
-            Next
-        End Sub
 
         Public ReadOnly Property Rows As New Rows()
     End Class
