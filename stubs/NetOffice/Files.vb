@@ -133,13 +133,10 @@ Namespace NetOffice.PowerPointApi
 
         ''' <summary>The token a package written here carries, or Nothing.</summary>
         Friend Function ReadToken(fileName As String) As String
-            Try
-                Using doc As PresentationDocument = PresentationDocument.Open(fileName, False)
-                    Return doc.PackageProperties.Identifier
-                End Using
-            Catch ex As Exception
-                Return Nothing
-            End Try
+            If Not File.Exists(fileName) Then Return Nothing
+            Using stream As Stream = File.OpenRead(fileName)
+                Return ReadToken(stream)
+            End Using
         End Function
 
         Friend Function ReadToken(stream As Stream) As String

@@ -218,12 +218,6 @@ Namespace NetOffice.OfficeApi
         End Property
 
         Public ReadOnly Property TextRange As TextRange2
-
-        Public ReadOnly Property HasText As MsoTriState
-            Get
-                Return If(TextRange.Text <> "", MsoTriState.msoTrue, MsoTriState.msoFalse)
-            End Get
-        End Property
     End Class
 
     Public Class TextRange2

@@ -1468,12 +1468,6 @@ Namespace NetOffice.PowerPointApi
                 Return _parent
             End Get
         End Property
-
-        Public ReadOnly Property HasText As MsoTriState
-            Get
-                Return If(TextRange.Text <> "", MsoTriState.msoTrue, MsoTriState.msoFalse)
-            End Get
-        End Property
     End Class
 
     Public Class TextRange
