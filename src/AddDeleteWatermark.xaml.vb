@@ -35,8 +35,9 @@ Partial Public Class AddDeleteWatermarkWindow
                     Dim tmpSlide As Slide = slidesRange(index)
 
                     ' The slide the watermark shapes came from already holds them, so it is
-                    ' skipped to avoid a duplicate copy there.
-                    If tmpSlide IsNot usedShapesParent Then
+                    ' skipped to avoid a duplicate copy there. Slides are told apart by ID, as each
+                    ' lookup gives a new wrapper object.
+                    If tmpSlide.SlideID <> usedShapesParent.SlideID Then
                         '粘贴Shapes到幻灯片，并且为了兼容之前的幻灯片大小，需要修改粘贴后的Shapes的Tag和位置
                         Call ChangeShapesTagsAndPostion(tmpSlide.Shapes.Paste(), True)
                     End If

@@ -53,7 +53,8 @@ Partial Public Class CropPictureWindow
             For index As Integer = 1 To shapes.Count
                 Dim shape As Shape = shapes.Item(index)
                 .SetMessage($"{index.ToString("D2")}/{shapes.Count.ToString("D2")}")
-                If NumericUpDownWidth.Value IsNot Nothing AndAlso NumericUpDownHeight.Value IsNot Nothing Then
+                ' Only pictures have a crop; any other shape in the selection is skipped.
+                If shape.Type = NetOffice.OfficeApi.Enums.MsoShapeType.msoPicture AndAlso NumericUpDownWidth.Value IsNot Nothing AndAlso NumericUpDownHeight.Value IsNot Nothing Then
                     ' The crop is the shape's current size minus the target, converted back to
                     ' points: a 10 cm high picture with a 4 cm target loses 6 cm, about 170 pt,
                     ' from the bottom.

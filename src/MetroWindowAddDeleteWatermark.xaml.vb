@@ -143,15 +143,17 @@ Public Class AddDeleteWatermarkWindow
     ''' </summary>
     Private Async Sub AddUsedShapesToSlides()
         Dim targetSlides As List(Of Slide) = SlidesSelector.SelectedSlides
+        SetUsedShapesRandomTag()
 
         For Each sld In targetSlides
             CopyUsedShapes()
             ChangeShapesTagsAndPostion(usedShapes)
+            ' The pasted copies get the tags, so the watermark can be found again for removal.
             Select Case SlidesSelector.PasteShapeMode
                 Case PasteShapeMode.Paste
-                    sld.Shapes.Paste()
+                    ChangeShapesTagsAndPostion(sld.Shapes.Paste())
                 Case PasteShapeMode.Duplicate
-                    sld.Shapes.Paste()
+                    ChangeShapesTagsAndPostion(sld.Shapes.Paste())
                 Case PasteShapeMode.CopyEntireSlide
             End Select
             Await Task.Delay(TaskDelayMilisecond)
@@ -174,6 +176,7 @@ Public Class AddDeleteWatermarkWindow
 
     Private Async Sub DeleteTagShapesInSlides()
         Dim targetSlides As List(Of Slide) = SlidesSelector.SelectedSlides
+        GetUsedShapesTags()
         For Each sld In targetSlides
             Dim shapesRang As ShapeRange = sld.Shapes.Range
             For Each sp In shapesRang

@@ -176,8 +176,8 @@ Partial Public Class CopyCircleWindow
                 copiedShape.Left = midX - Math.Cos(currentAngle / 180 * pi) * radius - copiedShape.Width / 2
                 copiedShape.Top = midY - Math.Sin(currentAngle / 180 * pi) * radius - copiedShape.Height / 2
                 If rotateShape = RotateShapeType.NoRotate Then
-                    ' Every copy takes the start angle as its rotation.
-                    copiedShape.Rotation = startAngle
+                    ' Every copy keeps the original shape's rotation.
+                    copiedShape.Rotation = selectedShape.Rotation
                 ElseIf rotateShape = RotateShapeType.AutomaticRotate Then
                     ' Subtracting 90 leaves a copy at 90 degrees, straight above the centre,
                     ' unrotated, while one at 0, on the left, turns by -90.

@@ -27,8 +27,8 @@ Partial Public Class CopyErrorDialogWindow
     ''' </summary>
     Dim cancel As Boolean = True
     Dim clipboardShape As Object
-    Dim startX As Integer
-    Dim startY As Integer
+    Dim startX As Single
+    Dim startY As Single
     Dim NeedRefreshPosition As Boolean
     Dim NeedRefreshCopyCount As Boolean
 
@@ -60,7 +60,7 @@ Partial Public Class CopyErrorDialogWindow
     ''' Count changes paste or delete shapes, so they are deferred until the mouse or key is
     ''' released instead of running on every slider tick.
     ''' </summary>
-    Private Sub slider_PreviewMouseUp() Handles sliderHorizonCount.PreviewMouseUp, sliderHorizonCount.PreviewKeyUp, sliderHorizonAngle.PreviewKeyUp, sliderHorizonAngle.PreviewMouseUp, sliderHorizonSpace.PreviewKeyUp, sliderHorizonSpace.PreviewMouseUp, sliderVerticalAngle.PreviewKeyUp, sliderVerticalAngle.PreviewMouseUp, sliderVerticalCount.PreviewKeyUp, sliderVerticalCount.PreviewMouseUp, sliderVerticalSpace.PreviewKeyUp, sliderVerticalSpace.PreviewMouseUp, numHorizonAngle.PreviewMouseUp, numHorizonCount.PreviewMouseUp, numHorizonSpace.PreviewMouseUp, numVerticalAngle.PreviewMouseUp, numVerticalCount.PreviewMouseUp, numVerticalSpace.PreviewMouseUp
+    Private Sub slider_PreviewMouseUp() Handles sliderHorizonCount.PreviewMouseUp, sliderHorizonCount.PreviewKeyUp, sliderHorizonAngle.PreviewKeyUp, sliderHorizonAngle.PreviewMouseUp, sliderHorizonSpace.PreviewKeyUp, sliderHorizonSpace.PreviewMouseUp, sliderVerticalAngle.PreviewKeyUp, sliderVerticalAngle.PreviewMouseUp, sliderVerticalCount.PreviewKeyUp, sliderVerticalCount.PreviewMouseUp, sliderVerticalSpace.PreviewKeyUp, sliderVerticalSpace.PreviewMouseUp, numHorizonAngle.PreviewMouseUp, numHorizonCount.PreviewMouseUp, numHorizonSpace.PreviewMouseUp, numVerticalAngle.PreviewMouseUp, numVerticalCount.PreviewMouseUp, numVerticalSpace.PreviewMouseUp, numHorizonAngle.PreviewKeyUp, numHorizonCount.PreviewKeyUp, numHorizonSpace.PreviewKeyUp, numVerticalAngle.PreviewKeyUp, numVerticalCount.PreviewKeyUp, numVerticalSpace.PreviewKeyUp
         If NeedRefreshPosition Then
             RefreshPositions()
             NeedRefreshPosition = False

@@ -51,13 +51,13 @@ Public Class ShapeLockWindow
         End If
     End Sub
     Private Sub ButtonRefresht_Click(sender As Object, e As Windows.RoutedEventArgs) Handles ButtonRefresh.Click
-        RefreshSlide(GetPresActiveWindow(Pres).Selection)
+        RefreshSlide(GetPresActiveWindow(Pres)?.Selection)
     End Sub
     Private Sub ButtonApply_Click(sender As Object, e As Windows.RoutedEventArgs) Handles ButtonApply.Click
-        ApplySlide(GetPresActiveWindow(Pres).Selection, False)
+        ApplySlide(GetPresActiveWindow(Pres)?.Selection, False)
     End Sub
     Private Sub ButtonApply_MouseRightButtonUp(sender As Object, e As Input.MouseButtonEventArgs) Handles ButtonApply.MouseRightButtonUp
-        ApplySlide(GetPresActiveWindow(Pres).Selection, True)
+        ApplySlide(GetPresActiveWindow(Pres)?.Selection, True)
     End Sub
 
     Private Sub NoLocks_PreviewMouseLeftButtonUp(sender As Object, e As Input.MouseButtonEventArgs)
@@ -100,12 +100,12 @@ Public Class ShapeLockWindow
                 IO.File.Delete(mSlideTempFile)
             Catch ex As Exception
             End Try
+            ' The user's clipboard is saved here and restored in Finally, even when the copy
+            ' fails, because the slide copy goes through the clipboard.
+            Dim mlipData As IDataObject = Clipboard.GetDataObject
             Try
                 mSlide = selSlide
                 mSlideId = mSlide.SlideID
-                ' The user's clipboard is saved here and restored below, because the slide copy
-                ' goes through the clipboard.
-                Dim mlipData As IDataObject = Clipboard.GetDataObject
                 mSlideTempFile = Path.Combine(ThisAddIn.TempFolder, "Slide" & GetRandomThings.GetRandomFileNameWithoutExtension & ".pptx")
                 Using FI = File.Create(mSlideTempFile)
                     Dim slideData As Object = ClipboardManager.CopySlide(selSlide)
@@ -125,13 +125,15 @@ Public Class ShapeLockWindow
                     End If
                 End Using
                 DataGridShapes.ItemsSource = mListShapes
-                Clipboard.SetDataObject(mlipData)
                 MessagePanel.SetMessage(My.Resources.MetroWindowShapeLockRefreshCompleted)
             Catch ex As Exception
                 MessagePanel.SetMessage(ex.Message)
+            Finally
+                Clipboard.SetDataObject(mlipData)
             End Try
         Catch ex As Exception
-            ' Reached when the selection has no slide, such as an empty presentation.
+            ' Reached when the selection has no slide, such as an empty presentation, or is Nothing
+            ' because no window of Pres is active.
             MessagePanel.SetMessage(My.Resources.ErrorNoSlidesOrReadOnly)
         End Try
     End Sub
@@ -160,8 +162,8 @@ Public Class ShapeLockWindow
 
             Dim isSameSlide As Boolean = curSlide.SlideID = mSlideId
             If forced OrElse isSameSlide Then
+                Dim currentDataObject As IDataObject = Clipboard.GetDataObject
                 Try
-                    Dim currentDataObject As IDataObject = Clipboard.GetDataObject
                     Clipboard.SetDataObject(mSlideDataObject)
                     Using PPDocument = PresentationDocument.Open(mSlideTempFile, True)
                         If PPDocument.PresentationPart IsNot Nothing AndAlso PPDocument.PresentationPart.Presentation IsNot Nothing Then
@@ -193,9 +195,10 @@ Public Class ShapeLockWindow
                     ' as the same slide.
                     mSlideId = mSlide.SlideID
                     mSlide.Tags.Add("Fenvolix Tools", "Fenvolix Tools")
-                    Clipboard.SetDataObject(currentDataObject)
                 Catch ex As Exception
                     MessagePanel.SetMessage(String.Format(My.Resources.MetroWindowShapeLockError, ex.Message))
+                Finally
+                    Clipboard.SetDataObject(currentDataObject)
                 End Try
             Else
                 MessagePanel.SetMessage(My.Resources.MetroWindowShapeLockApplyWarning)

@@ -35,9 +35,10 @@ Public Class OpenXmlSlide : Inherits Generic.List(Of OpenXmlShape) : Implements 
             Return mSlide.InnerXml
         End Get
         Set(ByVal Value As String)
-            ' Unlike the Slide setter, this does not rebuild the list, so existing wrappers still
-            ' point at the elements that were replaced.
+            ' Like the Slide setter, this rebuilds the list, so its wrappers point at the new
+            ' elements.
             mSlide.InnerXml = Value
+            reset()
             RaisePropertyChanged("Xml")
         End Set
     End Property
@@ -179,9 +180,9 @@ Public Class OpenXmlShape : Implements INotifyPropertyChanged
 
     ''' <summary>
     ''' All lock properties behave alike. The getter gives Nothing when this shape's locks type has
-    ''' no such property and False when the attribute is absent. Setting False removes the attribute
-    ''' instead of writing false. The change event is raised even when the locks type has no such
-    ''' property.
+    ''' no such property and False when the attribute is absent. Setting False or Nothing removes
+    ''' the attribute instead of writing false. The change event is raised even when the locks type
+    ''' has no such property.
     ''' </summary>
     Public Property NoAdjustHandles() As Boolean?
         Get
@@ -339,7 +340,7 @@ Public Class OpenXmlShape : Implements INotifyPropertyChanged
         Dim pi As System.Reflection.PropertyInfo = obj.GetType().GetProperty(propertyName)
         ' A lock that this shape type lacks is ignored without any error.
         If pi IsNot Nothing Then
-            pi.SetValue(obj, BooleanValueToTrueOrNothing(propertyValue), Nothing)
+            pi.SetValue(obj, BooleanValueToTrueOrNothing(propertyValue.GetValueOrDefault), Nothing)
         End If
     End Sub
 #End Region

@@ -29,11 +29,12 @@ Partial Public Class TimeScaleWindow
     End Sub
     ' 更改倍速，更新时长
     Private Sub numScale_ValueChanged()
-        TxtPreviewDuration.Text = TimeSpan.FromMilliseconds(CurrentDuration.TotalMilliseconds * numScale.Value).ToString(TimeFormat)
+        ' An empty scale box counts as a scale of 1.
+        TxtPreviewDuration.Text = TimeSpan.FromMilliseconds(CurrentDuration.TotalMilliseconds * If(numScale.Value, 1)).ToString(TimeFormat)
     End Sub
     ' 应用放缩
     Private Sub ButtonApply_Click(sender As Object, e As RoutedEventArgs) Handles ButtonApply.Click
-        ApplySlidesScale(numScale.Value)
+        ApplySlidesScale(If(numScale.Value, 1))
         RefreshSlidesDuration()
     End Sub
     ' 退出按钮

@@ -15,6 +15,10 @@ Public Class ShapeToolsTests
         Assert.Contains("noMove=""1""", shapes.Xml)
         shapes(0).NoMove = False
         Assert.DoesNotContain("noMove", shapes.Xml)
+        ' Setting the XML rebuilds the list, so later edits reach the new elements.
+        shapes.Xml = shapes.Xml
+        shapes(0).NoResize = True
+        Assert.Contains("noResize=""1""", shapes.Xml)
     End Sub
 
 End Class
