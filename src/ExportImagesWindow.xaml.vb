@@ -34,7 +34,7 @@ Partial Public Class ExportImagesWindow
             .SetProgress(0)
             Dim exported As Integer = 0
             For Each slide As Slide In saveSlides
-                .SetMessage($"{slide.SlideIndex.ToString("D2")}/{SlidesSelector.SelectedSlides.Count.ToString("D2")}")
+                .SetMessage($"{(exported + 1).ToString("D2")}/{SlidesSelector.SelectedSlides.Count.ToString("D2")}")
 
                 Dim tempName = $"{slide.SlideID}.png"
                 ' The file name comes from SlideID, which stays with the slide when slides are

@@ -7,8 +7,8 @@ Imports System.Drawing
 Public Class JoinImages
 
     ''' <summary>
-    ''' Errors while drawing or saving are only printed to the debug output. The size check above
-    ''' the Try throws to the caller.
+    ''' Errors while drawing or saving, and the size check, are printed to the debug output and
+    ''' thrown to the caller.
     ''' </summary>
     Public Shared Sub MergeImage(settings As JoinImagesSetting, exportFileName As String)
         With settings
@@ -33,8 +33,10 @@ Public Class JoinImages
 
             Dim imgList As New List(Of Bitmap)
             For Each m As String In fileNameList
-                Using stream = File.OpenRead(m)
-                    imgList.Add(Image.FromStream(stream))
+                ' GDI+ reads the stream as long as the image lives, so each image is copied into a
+                ' bitmap of its own before the stream closes.
+                Using stream = File.OpenRead(m), streamImage = Image.FromStream(stream)
+                    imgList.Add(New Bitmap(streamImage))
                     stream.Close()
                 End Using
             Next
@@ -64,11 +66,11 @@ Public Class JoinImages
                 imgHeight = imgOriginHeight
                 imgWidth = imgOriginWidth
             End If
-            ' A side above 65535 pixels is refused before the bitmap is allocated.
-            If imgTotalY > UShort.MaxValue Or imgTotalX > UShort.MaxValue Then
-                Throw New Exception(My.Resources.MetroWindowJoinImagesErrorMaxSize)
-            End If
             Try
+                ' A side above 65535 pixels is refused before the bitmap is allocated.
+                If imgTotalY > UShort.MaxValue Or imgTotalX > UShort.MaxValue Then
+                    Throw New Exception(My.Resources.MetroWindowJoinImagesErrorMaxSize)
+                End If
                 '创建拼合图
                 Using imageTotal As New Bitmap(imgTotalX, imgTotalY)
                     Using graph As Graphics = Graphics.FromImage(imageTotal)
@@ -129,6 +131,7 @@ Public Class JoinImages
 
             Catch e As Exception
                 Debug.Print(e.Message)
+                Throw
             Finally
                 ' Source images are disposed whether or not the join succeeded.
                 For Each g In imgList

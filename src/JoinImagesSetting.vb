@@ -209,10 +209,10 @@ Public Class JoinImagesSetting
         End With
     End Sub
     ''' <summary>
-    ''' The value passes through VariantType, an Integer-backed enum. Margins are therefore saved as
-    ''' whole numbers, and Booleans as -1 or 0, which read back as True or False.
+    ''' The value is saved as its text, so fractional margins keep their fraction, and Booleans
+    ''' read back as True or False.
     ''' </summary>
-    Private Sub SaveSettingToRegistry(keyName As String, value As VariantType)
+    Private Sub SaveSettingToRegistry(keyName As String, value As String)
         SaveSetting("Fenvolix Tools", APP_SEC, keyName, value)
     End Sub
     ''' <summary>

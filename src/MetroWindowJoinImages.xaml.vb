@@ -86,8 +86,8 @@ Partial Public Class JoinImagesWindow
         ' Skip exporting if the slides aren't changed
         Dim setting = Me.Settings
         ' Export is skipped only when both the width and the slide count equal those of the last
-        ' export.
-        If setting.FullWidth = _exportedImageWidth And Pres.Slides.Count = _fileNameListCount Then Exit Sub
+        ' export and every selected slide's image is there.
+        If setting.FullWidth = _exportedImageWidth And Pres.Slides.Count = _fileNameListCount AndAlso setting.FileNameExportList.All(AddressOf IO.File.Exists) Then Exit Sub
 
         ' Export height that keeps the slide's aspect ratio, e.g. width 1200 on a 960 x 540 slide
         ' gives 1200 / 960 * 540 = 675.

@@ -12,7 +12,7 @@ Partial Public Class OnekeyLibraryWindow
     If SlideRange Is Nothing Then Return
     Dim cpdc As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextSetting)
     Dim ProgressDialog As ProgressDialogController = cpdc
-    System.Threading.Thread.Sleep(30)
+    Await Task.Delay(30)
     Dim SlidesCount As Integer = SlideRange.Count
     ' The font theme is set once on the master, and only from the first tab.
     If TabsOnekey.SelectedIndex = 0 Then
@@ -30,7 +30,8 @@ Partial Public Class OnekeyLibraryWindow
           nongroup(Shape)
         End If
       Next
-      System.Threading.Thread.Sleep(30)
+      ' Awaiting lets the progress dialog repaint between slides.
+      Await Task.Delay(30)
     Next
     Await ProgressDialog.CloseAsync()
     Dim mds As New MetroDialogSettings
