@@ -51,6 +51,8 @@ Partial Public Class ColorPickerDialog
     End Sub
     Private Sub MetroWindowColorPickerDialog_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MetroWindowColorPickerDialog.Closing
         OKButton.IsEnabled = False
+        ' A closed dialog must not keep the global Esc hot key.
+        UnRegisterGlobalHotKey()
     End Sub
     Private Sub LockOrPickButton_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles LockOrPickButton.Click
         LockOrPick()

@@ -186,6 +186,8 @@ Partial Public Class ColorLabWindow
 
         ' 将所有的 XML 文件读入到离线的缓存当中
         ColorSchemesCollection.Clear()
+        ' The folder exists only once Office or this window has saved a theme colour set.
+        Directory.CreateDirectory(ThemeColorsFolderPath)
         ' The extension check is case-sensitive, so ".XML" files are skipped.
         For Each FilePath As String In From filename As String In Directory.GetFiles(ThemeColorsFolderPath) Where System.IO.Path.GetExtension(filename) = ".xml"
             ClrTheme = PowerPointColorSchemes.FromXmlFile(FilePath)
@@ -302,9 +304,9 @@ Partial Public Class ColorLabWindow
         ProgressDialogController = Await DialogCoordinator.Instance.ShowProgressAsync(Me, "正在应用预设的颜色主题", "正在将预设的颜色主题应用到幻灯片上")
 
         With App.ActiveWindow
-            ' Slides change only when the selection type is shapes. A Nothing argument falls back
-            ' to the scheme in the editor.
-            If .Selection.Type = NetOffice.PowerPointApi.Enums.PpSelectionType.ppSelectionShapes Then ApplySlidesColorScheme(.Selection.SlideRange, If(ColorScheme Is Nothing, CurrentEditColorScheme, ColorScheme))
+            ' Slides change whenever something is selected: slides in the thumbnail pane, or shapes
+            ' or text on a slide. A Nothing argument falls back to the scheme in the editor.
+            If .Selection.Type <> NetOffice.PowerPointApi.Enums.PpSelectionType.ppSelectionNone Then ApplySlidesColorScheme(.Selection.SlideRange, If(ColorScheme Is Nothing, CurrentEditColorScheme, ColorScheme))
         End With
 
         ProgressDialogController.SetMessage("从 Web 下载颜色主题库")

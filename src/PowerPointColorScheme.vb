@@ -65,7 +65,9 @@ Public Class PowerPointColorScheme
 	End Function
 
 	Public Function Clone() As Object Implements ICloneable.Clone
-		' Shallow copy. Color is a structure and is copied by value.
-		Return MemberwiseClone()
+		' Shallow copy. Color is a structure and is copied by value; the copy has no listeners.
+		Dim copy As PowerPointColorScheme = CType(MemberwiseClone(), PowerPointColorScheme)
+		copy.PropertyChangedEvent = Nothing
+		Return copy
 	End Function
 End Class

@@ -276,6 +276,8 @@ Public Class PowerPointColorSchemes
 	Public Function Clone() As Object Implements ICloneable.Clone
 		' MemberwiseClone は PowerPointColorSchemes クラスのコピーを生成します
 		Dim ColorTheme As PowerPointColorSchemes = CType(Me.MemberwiseClone, PowerPointColorSchemes)
+		' The copy starts with no listeners of its own.
+		ColorTheme.PropertyChangedEvent = Nothing
 		' カラースキーム情報をコピー
 		ColorTheme.List = Me.m_List.Select(Function(item) CType(item.Clone, PowerPointColorScheme)).ToList
 
@@ -350,6 +352,8 @@ Public Class PowerPointColorSchemes
 			Dim b As Byte() = New UTF8Encoding(True).GetBytes(xmlCustomColor.OuterXml)
 			xmlFs.Write(b, 0, b.Length)
 		End Using
+		' Save and Delete act on the file just written from now on.
+		Me.FilePath = savePath
 	End Sub
 
 	''' <summary>

@@ -37,12 +37,13 @@ Partial Public Class ColorLabWindow
 
         Dim Settings = New MetroDialogSettings() With {.AffirmativeButtonText = My.Resources.TextAffirmative}
 
-        ' Any failure skips the confirmation and is never reported.
+        ' Any failure skips the confirmation and is reported instead.
         Try
             Dim oPpt As _Presentation = CType(Me.App, _Application).ActivePresentation
             ApplySlidesColorScheme(CType(Me.App, _Application).ActiveWindow.Selection.SlideRange, selItem)
             Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", String.Format(My.Resources.MetroWindowColorLabApplyDone, selItem.Name), MessageDialogStyle.Affirmative, Settings)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Fenvolix Tools")
         End Try
     End Sub
 
@@ -58,11 +59,12 @@ Partial Public Class ColorLabWindow
         Try
             Dim oPpt As _Presentation = CType(Me.App, _Application).ActivePresentation
             ' The theme is updated before the slides; a failure in either step skips the
-            ' confirmation silently.
+            ' confirmation and is reported instead.
             ApplyThemeColorScheme(oPpt.SlideMaster.Theme.ThemeColorScheme, SelectedScheme)
             ApplySlidesColorScheme(oPpt.Slides.Range(), SelectedScheme)
             Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", String.Format(My.Resources.MetroWindowColorLabApplyDone, SelectedScheme.Name), MessageDialogStyle.Affirmative, Settings)
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Information, "Fenvolix Tools")
         End Try
     End Sub
 #End Region
