@@ -22,11 +22,14 @@ Public Class JsonApi
             With request
                 .Method = "POST"
                 .Timeout = CInt(MAX_ELAPSED_MILISECOND)
-                .ContentType = "text/json"
 
                 ' Headers must be set before GetRequestStream, because they cannot change once the
-                ' body is being written.
+                ' body is being written. The content type goes after them, as replacing the
+                ' collection drops it.
                 .Headers = headers
+                .ContentType = "text/json"
+                ' A reply compressed as the Accept-Encoding header allows is unpacked on reading.
+                DirectCast(request, HttpWebRequest).AutomaticDecompression = DecompressionMethods.GZip
 
                 Using dataStream As Stream = .GetRequestStream()
                     dataStream.Write(data, 0, data.Length)

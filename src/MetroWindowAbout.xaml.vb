@@ -205,17 +205,20 @@ Public Class AboutWindow
 
         Dim dataContext As Tuple(Of Uri, String) = New Tuple(Of Uri, String)(New Uri(New Uri(ThisAddIn.UPDATE_JSON_URL), ThisAddIn.Update.DownloadUrl), downloadFilePath)
 
+        ' A failed download is told with its own error instead of the MD5 message.
+        Dim failureMessage As String = MetroWindowAboutUpdateMD5NotSame
         Try
             Await _webClient.DownloadFileTaskAsync(dataContext.Item1, dataContext.Item2)
         Catch ex As Exception
             Debug.WriteLine(ex.Message)
+            failureMessage = ex.Message
         End Try
 
         ButtonUpdate.Content = MetroWindowAboutUpdateCheckMD5
         If CheckMD5() Then
             ButtonUpdate.Content = MetroWindowAboutUpdateStartUpdate
         Else
-            Await Dialogs.DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", MetroWindowAboutUpdateMD5NotSame, Dialogs.MessageDialogStyle.Affirmative, settings)
+            Await Dialogs.DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", failureMessage, Dialogs.MessageDialogStyle.Affirmative, settings)
             ButtonUpdate.Content = MetroWindowAboutUpdateReDownload
         End If
 

@@ -74,9 +74,9 @@ Public Class ShareWindow
     ''' </summary>
     Private Function GenerateShareUrl(ByVal UrlFormat As String) As String
         If InStr(UrlFormat, "3") Then
-            Return String.Format(UrlFormat, Uri.EscapeUriString(SharedTitle), Uri.EscapeUriString(TextboxShare.Text), Uri.EscapeUriString(SharedHttpUrl), Uri.EscapeUriString(SharedImageUrl))
+            Return String.Format(UrlFormat, Uri.EscapeDataString(SharedTitle), Uri.EscapeDataString(TextboxShare.Text), Uri.EscapeDataString(SharedHttpUrl), Uri.EscapeDataString(SharedImageUrl))
         Else
-            Return String.Format(UrlFormat, Uri.EscapeUriString(TextboxShare.Text), Uri.EscapeUriString(SharedHttpUrl), Uri.EscapeUriString(SharedImageUrl))
+            Return String.Format(UrlFormat, Uri.EscapeDataString(TextboxShare.Text), Uri.EscapeDataString(SharedHttpUrl), Uri.EscapeDataString(SharedImageUrl))
         End If
 
     End Function

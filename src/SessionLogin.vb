@@ -25,8 +25,8 @@ Public Class SessionLogin
         ' Start changes this instance itself; each call overwrites time and cmds.
         Dim loginSession = Me
         With loginSession
-            ' Whole seconds since the Unix epoch, counted from the local clock (DateTime.Now).
-            .time = CLng((DateTime.Now - New DateTime(1970, 1, 1)).TotalSeconds)
+            ' Whole seconds since the Unix epoch, counted from the clock in UTC.
+            .time = CLng((DateTime.UtcNow - New DateTime(1970, 1, 1)).TotalSeconds)
             'login request
             Dim LoginCmds As New Commands
             Dim command As CommandItem = New CommandItem

@@ -242,11 +242,11 @@ Public Class ThisAddIn
 
     <RegisterErrorHandler()>
     Public Shared Sub RegisterErrorHandler(ByVal methodKind As RegisterErrorMethodKind, ByVal exception As Exception)
-        MsgBox("Error: " & methodKind.ToString & vbNewLine & exception.InnerException.ToString & vbNewLine & exception.Message)
+        MsgBox("Error: " & methodKind.ToString & vbNewLine & exception.InnerException?.ToString & vbNewLine & exception.Message)
     End Sub
 
     Protected Overrides Sub OnError(ByVal methodKind As ErrorMethodKind, ByVal exception As System.Exception)
-        MsgBox("Error: " & methodKind.ToString & vbNewLine & exception.InnerException.ToString & vbNewLine & exception.Message)
+        MsgBox("Error: " & methodKind.ToString & vbNewLine & exception.InnerException?.ToString & vbNewLine & exception.Message)
     End Sub
 
 #End Region ' ErrorHandling
@@ -819,7 +819,7 @@ Public Class ThisAddIn
                         Try
                             ' Only the copies on the last selected slide end up selected. Failures
                             ' while selecting are ignored so the paste still counts as done.
-                            If sld Is selectedSlides(selectedSlides.Count) Then
+                            If sld.SlideID = selectedSlides(selectedSlides.Count).SlideID Then
                                 Wnd.Selection.Unselect()
                                 For Each pastedShape In pastedShapes
                                     ' Passing msoFalse as Replace adds each shape to the current
@@ -1217,6 +1217,8 @@ Public Class ThisAddIn
             killProcess.Start()
             killProcess.StandardInput.WriteLine("TASKKILL /F /IM ZoomIt64.exe")
             killProcess.StandardInput.WriteLine("TASKKILL /F /IM ZoomIt.exe")
+            ' The end of its input lets the shell exit once both commands have run.
+            killProcess.StandardInput.Close()
             killProcess.Close()
         End If
         ToggleButtonZoomItPressed = False
@@ -1430,7 +1432,9 @@ Public Class ThisAddIn
             Try
                 ' Removes the whole settings section, so edition, language, welcome and update
                 ' options go back to their defaults on the next read.
-                DeleteSetting(APP_SECTION)
+                ' Before anything is saved the section is missing, DeleteSetting would throw, and
+                ' there is nothing to delete.
+                If Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\" & APP_SECTION) IsNot Nothing Then DeleteSetting(APP_SECTION)
                 DeleteTempFolders()
                 RefreshUILanguage()
             Catch ex As Exception

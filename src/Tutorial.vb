@@ -42,7 +42,9 @@ Public Class Tutorial
             .id = id
             ' The image file is read here, so a missing or unreadable file throws before any
             ' tutorial is built.
-            .image = Base64Image.ImageToBase64(Drawing.Image.FromFile(imageFilePath), Drawing.Imaging.ImageFormat.Png)
+            Using img = Drawing.Image.FromFile(imageFilePath)
+                .image = Base64Image.ImageToBase64(img, Drawing.Imaging.ImageFormat.Png)
+            End Using
             .title = title
             .cat = category
             .desc = desc

@@ -10,6 +10,8 @@ Public Class LocalListener
 
     Public ReadOnly Property Prefix As String
     Public ReadOnly Received As New List(Of (Url As String, Body As Byte(), Headers As WebHeaderCollection))
+    ''' <summary>Headers added to every answer from now on.</summary>
+    Public ReadOnly ResponseHeaders As New WebHeaderCollection()
 
     Private ReadOnly _listener As New HttpListener()
     Private ReadOnly _handler As Func(Of HttpListenerRequest, (Status As Integer, Body As Byte()))
@@ -38,6 +40,7 @@ Public Class LocalListener
                     Received.Add((ctx.Request.Url.PathAndQuery, ms.ToArray(), CType(ctx.Request.Headers, WebHeaderCollection)))
                 End SyncLock
                 ctx.Response.StatusCode = answer.Status
+                ctx.Response.Headers.Add(ResponseHeaders)
                 ctx.Response.ContentLength64 = answer.Body.Length
                 ctx.Response.OutputStream.Write(answer.Body, 0, answer.Body.Length)
                 ctx.Response.Close()

@@ -65,6 +65,8 @@ Public Class SharedClassesTests
         Dim serverTime As Long = CLng((DateTime.Now - New DateTime(1970, 1, 1)).TotalSeconds) + 100
         Dim reply = SessionLoginResult.FromJsonString("{""errno"":0,""result"":{""login"":{""server_time"":" & serverTime & "}}}")
         Assert.InRange(reply.time_diff, 99, 101)
+        ' An error reply has no login; its errno reaches the caller.
+        Assert.Equal(7, SessionLoginResult.FromJsonString("{""errno"":7}").errno)
     End Sub
 
 End Class

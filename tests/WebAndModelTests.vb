@@ -52,8 +52,12 @@ Public Class WebAndModelTests
     End Sub
 
     <Fact>
-    Public Sub JsonApi_PostsGzipWithTheRequestSignAndGivesEmptyOnError()
-        Using server As New LocalListener(Function(r) If(r.Url.AbsolutePath = "/ok", (200, Encoding.UTF8.GetBytes("{""errno"":0}")), (500, New Byte() {})))
+    Public Sub JsonApi_PostsGzipWithTheRequestSignReadsAGzipReplyAndGivesEmptyOnError()
+        Dim packed As New MemoryStream()
+        Using gz As New GZipStream(packed, CompressionMode.Compress)
+            gz.Write(Encoding.UTF8.GetBytes("{""errno"":2}"), 0, 11)
+        End Using
+        Using server As New LocalListener(Function(r) If(r.Url.AbsolutePath = "/ok", (200, Encoding.UTF8.GetBytes("{""errno"":0}")), If(r.Url.AbsolutePath = "/gzip", (200, packed.ToArray()), (500, New Byte() {}))))
             Dim body = "{""cmd"":""ZoomIt""}"
             Assert.Equal("{""errno"":0}", Fenvolix.Tools.JsonApi.api_request(server.Prefix & "ok", body, "key"))
             Dim sent = server.Received.Single()
@@ -64,6 +68,9 @@ Public Class WebAndModelTests
                 Assert.Equal(body, reader.ReadToEnd())
             End Using
             Assert.Equal(String.Empty, Fenvolix.Tools.JsonApi.api_request(server.Prefix & "fails", body, "key"))
+            ' The server may compress its reply, as the request's Accept-Encoding allows.
+            server.ResponseHeaders.Add("Content-Encoding", "gzip")
+            Assert.Equal("{""errno"":2}", Fenvolix.Tools.JsonApi.api_request(server.Prefix & "gzip", body, "key"))
         End Using
     End Sub
 
