@@ -84,11 +84,11 @@ Partial Public Class AddDeleteWatermarkWindow
 
             Await controller.CloseAsync()
 
-            Dim mdr As MessageDialogResult = Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools",
+            Dim result As MessageDialogResult = Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools",
                                                                                                 String.Format(My.Resources.MetroWindowAddDeleteWatermarkDeleteCount, deleteShapes.Count),
                                                                                                 MessageDialogStyle.AffirmativeAndNegative, metroDialogSettings)
 
-            If mdr = MessageDialogResult.Affirmative Then
+            If result = MessageDialogResult.Affirmative Then
 
                 controller = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextProcessing, True, metroDialogSettings)
                 Dim deleteShapesCount As Integer = deleteShapes.Count

@@ -11,7 +11,7 @@ Partial Public Class CropPictureWindow
     ''' cancelled or fails.
     ''' </summary>
     Private Async Sub ButtonExcute_Click(sender As Object, e As RoutedEventArgs) Handles ButtonCrop.Click
-        Dim c As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextProcessing, True)
+        Dim controller As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextProcessing, True)
 
         Dim s As String = NumericUpDownHeight.Value
         Dim h As Single = CentimetersToPoints(s)
@@ -26,8 +26,8 @@ Partial Public Class CropPictureWindow
         Try
             For i As Integer = 1 To shapes.Count
                 Dim shape = shapes(i)
-                c.SetProgress(i / shapes.Count)
-                c.SetMessage(String.Format(My.Resources.MetroWindowCropPictureProcess, i))
+                controller.SetProgress(i / shapes.Count)
+                controller.SetMessage(String.Format(My.Resources.MetroWindowCropPictureProcess, i))
 
                 With shape
                     If .Type = MsoShapeType.msoPicture Then
@@ -41,7 +41,7 @@ Partial Public Class CropPictureWindow
                         ' picture's full-size points.
                         .ScaleHeight(1, MsoTriState.msoTrue)
                         .ScaleWidth(1, MsoTriState.msoTrue)
-                        Dim r As Single = .Height, _w As Single = .Width
+                        Dim fullHeight As Single = .Height, fullWidth As Single = .Width
 
                         With .PictureFormat
                             Dim a As Single
@@ -49,14 +49,14 @@ Partial Public Class CropPictureWindow
                             ' Otherwise trim the top and bottom. Example: a 400×300 picture
                             ' (width × height) with a square target gives a = (400 − 300)/2 =
                             ' 50 off each side.
-                            If h / w > r / _w Then
-                                a = (_w - w / h * r) / 2
+                            If h / w > fullHeight / fullWidth Then
+                                a = (fullWidth - w / h * fullHeight) / 2
                                 .CropLeft = a
                                 .CropTop = 0
                                 .CropRight = a
                                 .CropBottom = 0
                             Else
-                                a = (r - h / w * _w) / 2
+                                a = (fullHeight - h / w * fullWidth) / 2
                                 .CropLeft = 0
                                 .CropTop = a
                                 .CropBottom = a
@@ -74,14 +74,14 @@ Partial Public Class CropPictureWindow
 
                 ' Cancel is only checked after a shape is finished, so no picture is left half
                 ' cropped.
-                If c.IsCanceled Then Exit For
+                If controller.IsCanceled Then Exit For
                 Await Task.Delay(5)
             Next
         Catch ex As Exception
             lastError = ex
         End Try
 
-        Await c.CloseAsync()
+        Await controller.CloseAsync()
 
         If lastError IsNot Nothing Then Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", lastError.Message)
     End Sub

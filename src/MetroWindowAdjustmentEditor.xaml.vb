@@ -48,23 +48,23 @@ Public Class AdjustmentEditorWindow
 
     Private Sub ResetAdjustments(ByVal targetShapes As ShapeRange)
         For Each sp As Shape In targetShapes
-            Dim p As MsoAutoShapeType = sp.AutoShapeType
-            Dim v As NetOffice.PowerPointApi.Adjustments = sp.Adjustments
+            Dim shapeType As MsoAutoShapeType = sp.AutoShapeType
+            Dim shapeAdjustments As NetOffice.PowerPointApi.Adjustments = sp.Adjustments
 
             ' For any type other than -2, defaults come from a throwaway shape of the same type
             ' added with zero size. They are copied item by item, and the throwaway shape is
             ' deleted.
-            If p <> -2 Then
+            If shapeType <> -2 Then
                 Dim i As Integer
-                Dim spnew As Shape = sp.Parent.Shapes _
-                        .AddShape(p, 0, 0, 0, 0)
-                Dim vv As NetOffice.PowerPointApi.Adjustments = spnew.Adjustments
+                Dim defaultShape As Shape = sp.Parent.Shapes _
+                        .AddShape(shapeType, 0, 0, 0, 0)
+                Dim defaultAdjustments As NetOffice.PowerPointApi.Adjustments = defaultShape.Adjustments
 
-                For i = 1 To v.Count
-                    v.Item(i) = vv.Item(i)
+                For i = 1 To shapeAdjustments.Count
+                    shapeAdjustments.Item(i) = defaultAdjustments.Item(i)
                 Next i
 
-                spnew.Delete()
+                defaultShape.Delete()
 
             Else
                 ' From here on, errors are ignored for the rest of the method, including later

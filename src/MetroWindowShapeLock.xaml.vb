@@ -80,14 +80,14 @@ Public Class ShapeLockWindow
         End If
         ' VB converts True to -1, so the sum is minus the number of locked shapes. With 3 settable
         ' shapes of which 2 are locked, the sum is -2 and Abs gives 2.
-        Dim txlockcount As Integer = Math.Abs(listSettableShapes.Sum(Function(sh) CInt(sh.GetType.GetProperty(propertyName).GetValue(sh))))
+        Dim lockedCount As Integer = Math.Abs(listSettableShapes.Sum(Function(sh) CInt(sh.GetType.GetProperty(propertyName).GetValue(sh))))
         ' If any settable shape is unlocked, all get locked. If all are locked, all get unlocked,
         ' so repeated clicks toggle.
-        If txlockcount < listSettableShapes.Count Then
+        If lockedCount < listSettableShapes.Count Then
             For Each sh In listSettableShapes
                 sh.GetType.GetProperty(propertyName).SetValue(sh, True)
             Next
-        ElseIf txlockcount = listSettableShapes.Count Then
+        ElseIf lockedCount = listSettableShapes.Count Then
             For Each sh In listSettableShapes
                 sh.GetType.GetProperty(propertyName).SetValue(sh, False)
             Next
@@ -102,7 +102,7 @@ Public Class ShapeLockWindow
             End Try
             ' The user's clipboard is saved here and restored in Finally, even when the copy
             ' fails, because the slide copy goes through the clipboard.
-            Dim mlipData As IDataObject = Clipboard.GetDataObject
+            Dim clipboardData As IDataObject = Clipboard.GetDataObject
             Try
                 mSlide = selSlide
                 mSlideId = mSlide.SlideID
@@ -129,7 +129,7 @@ Public Class ShapeLockWindow
             Catch ex As Exception
                 MessagePanel.SetMessage(ex.Message)
             Finally
-                Clipboard.SetDataObject(mlipData)
+                Clipboard.SetDataObject(clipboardData)
             End Try
         Catch ex As Exception
             ' Reached when the selection has no slide, such as an empty presentation, or is Nothing

@@ -84,9 +84,9 @@ Public Class AlignmentToolWindow
             ' ShapeRange is 1-based, so Item(Count) is the last shape in the range; its size is
             ' the reference for all the others.
             Dim shp As NetOffice.PowerPointApi.Shape = shpr.Item(shpr.Count)
-            Dim ah As Single = shp.Height
+            Dim referenceHeight As Single = shp.Height
             For Each shape In win.Selection.ShapeRange
-                shape.Height = ah
+                shape.Height = referenceHeight
             Next
             win.Activate()
         Catch ex As Exception
@@ -99,9 +99,9 @@ Public Class AlignmentToolWindow
             Dim win As NetOffice.PowerPointApi.DocumentWindow = App.ActiveWindow
             Dim shpr As NetOffice.PowerPointApi.ShapeRange = win.Selection.ShapeRange
             Dim shp As NetOffice.PowerPointApi.Shape = shpr.Item(shpr.Count)
-            Dim ah As Single = shp.Width
+            Dim referenceWidth As Single = shp.Width
             For Each shape In win.Selection.ShapeRange
-                shape.Width = ah
+                shape.Width = referenceWidth
             Next
             win.Activate()
         Catch ex As Exception
@@ -130,12 +130,12 @@ Public Class AlignmentToolWindow
     End Sub
 
     Private Sub SelectShapes(ByVal Shapes As NetOffice.PowerPointApi.ShapeRange)
-        Dim val As String = "QuickSelectString"
+        Dim settingKey As String = "QuickSelectString"
         Dim qs_str As String = TextBoxQuickSelect.Text
         If qs_str <> "" Then
             ' The pattern is stored only when it is not empty, and it is stored before any
             ' matching is done.
-            SaveSetting("Fenvolix Tools", app_Sec, val, qs_str)
+            SaveSetting("Fenvolix Tools", app_Sec, settingKey, qs_str)
             For Each sh In Shapes
                 ' Both sides are lowercased, so the Like pattern matches case-insensitively.
                 ' msoFalse adds each match to the current selection instead of replacing it.
@@ -202,23 +202,23 @@ Public Class AlignmentToolWindow
     End Sub
 
     Private Sub ToggleButtonShapesOrSlide_Checked(sender As Object, e As RoutedEventArgs) Handles ToggleButtonShapesOrSlide.Checked
-        Dim tbis As Primitives.ToggleButton = TryCast(sender, Primitives.ToggleButton)
-        Dim rect As Rectangle = TryCast(tbis.Content, Shapes.Rectangle)
+        Dim toggle As Primitives.ToggleButton = TryCast(sender, Primitives.ToggleButton)
+        Dim rect As Rectangle = TryCast(toggle.Content, Shapes.Rectangle)
         Dim ib As ImageBrush = TryCast(rect.Fill, ImageBrush)
         ' The icon and tooltip switch to slide mode.
         Dim imgs As ImageSource = New BitmapImage(New Uri("pack://application:,,,/Fenvolix.Tools;component/Resources/AlignTools/AlignTools.Slides.png"))
         ib.ImageSource = imgs
-        tbis.ToolTip = My.Resources.MetroWindowAlignmentToolSlide
+        toggle.ToolTip = My.Resources.MetroWindowAlignmentToolSlide
         If IsApplicationChecked = False Then IsChecked = True
     End Sub
 
     Private Sub ToggleButtonShapesOrSlide_Unchecked(sender As Object, e As RoutedEventArgs) Handles ToggleButtonShapesOrSlide.Unchecked
-        Dim tbis As Primitives.ToggleButton = TryCast(sender, Primitives.ToggleButton)
-        Dim rect As Rectangle = TryCast(tbis.Content, Shapes.Rectangle)
+        Dim toggle As Primitives.ToggleButton = TryCast(sender, Primitives.ToggleButton)
+        Dim rect As Rectangle = TryCast(toggle.Content, Shapes.Rectangle)
         Dim ib As ImageBrush = TryCast(rect.Fill, ImageBrush)
         Dim imgs As ImageSource = New BitmapImage(New Uri("pack://application:,,,/Fenvolix.Tools;component/Resources/AlignTools/AlignTools.Objects.png"))
         ib.ImageSource = imgs
-        tbis.ToolTip = My.Resources.MetroWindowAlignmentToolShapes
+        toggle.ToolTip = My.Resources.MetroWindowAlignmentToolShapes
         If IsApplicationChecked = False Then IsChecked = False
     End Sub
 
