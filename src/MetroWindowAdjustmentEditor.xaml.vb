@@ -54,7 +54,7 @@ Public Class AdjustmentEditorWindow
             ' For any type other than -2, defaults come from a throwaway shape of the same type
             ' added with zero size. They are copied item by item, and the throwaway shape is
             ' deleted.
-            If shapeType <> -2 Then
+            If shapeType <> MsoAutoShapeType.msoShapeMixed Then
                 Dim i As Integer
                 Dim defaultShape As Shape = sp.Parent.Shapes _
                         .AddShape(shapeType, 0, 0, 0, 0)

@@ -120,7 +120,7 @@ Public Class AlignmentToolWindow
             For Each shape In win.Selection.ShapeRange
                 ' The aspect ratio is unlocked first, otherwise setting Width would also rescale
                 ' Height.
-                shape.LockAspectRatio = 0
+                shape.LockAspectRatio = NetOffice.OfficeApi.Enums.MsoTriState.msoFalse
                 shape.Width = w
                 shape.Height = h
             Next
