@@ -16,7 +16,7 @@ Public Class AddDeleteWatermarkWindow
     Private Const TaskDelayMilisecond As Integer = 10
 
     Dim App As NetOffice.PowerPointApi.Application = NetOffice.PowerPointApi.Application.GetActiveInstance
-    Dim Wnd As NetOffice.PowerPointApi.DocumentWindow = CType(NetOffice.PowerPointApi.Application.GetActiveInstance, _Application).ActiveWindow
+    Dim Wnd As NetOffice.PowerPointApi.DocumentWindow = NetOffice.PowerPointApi.Application.GetActiveInstance.ActiveWindow
 
     Dim usedShapes As ShapeRange
     Dim usedShapesCilpboard As IDataObject

@@ -11,7 +11,7 @@ Public Class AdjustmentEditorWindow
     Private WithEvents App_Host As NetOffice.PowerPointApi.Application
 
     Private Sub MetroWindowAdjustmentEditor_Activated(sender As Object, e As EventArgs) Handles Me.Activated
-        App_Host_WindowSelectionChange(CType(App_Host, _Application).ActiveWindow.Selection)
+        App_Host_WindowSelectionChange(App_Host.ActiveWindow.Selection)
     End Sub
 
     Private Sub MetroWindowAdjustmentEditor_Closed(sender As Object, e As EventArgs) Handles Me.Closed
@@ -24,7 +24,7 @@ Public Class AdjustmentEditorWindow
 
     Private Sub MetroWindowAdjustmentEditor_Initialized(sender As Object, e As EventArgs) Handles Me.Initialized
         App_Host = NetOffice.PowerPointApi.Application.GetActiveInstance
-        App_Host_WindowSelectionChange(CType(App_Host, _Application).ActiveWindow.Selection)
+        App_Host_WindowSelectionChange(App_Host.ActiveWindow.Selection)
     End Sub
 
 #End Region
@@ -87,8 +87,8 @@ Public Class AdjustmentEditorWindow
 
         Try
             ' Errors are swallowed, so a reset with nothing selected does nothing.
-            ResetAdjustments(CType(App_Host, _Application).ActiveWindow.Selection.ShapeRange)
-            App_Host_WindowSelectionChange(CType(App_Host, _Application).ActiveWindow.Selection)
+            ResetAdjustments(App_Host.ActiveWindow.Selection.ShapeRange)
+            App_Host_WindowSelectionChange(App_Host.ActiveWindow.Selection)
         Catch ex As Exception
 
         End Try

@@ -139,7 +139,7 @@ Public Class TweenWindow
         Dim TweenShapes As New Collection
         ' Starts a separate undo entry, so undo does not merge the generated shapes with the
         ' user's previous action.
-        CType(Wnd.Application, NetOffice.PowerPointApi._Application).StartNewUndoEntry()
+        Wnd.Application.StartNewUndoEntry()
         With oShps
             Dim Sld As Slide = CType(.Parent, Slide) '序列所在页
             If .Count = 2 Then '选择了两个对象时
@@ -322,7 +322,7 @@ Public Class TweenWindow
 
             ' Any failure here (no window, no shape selection) is swallowed. oShps then stays
             ' Nothing and is reported as no selection.
-            Wnd = CType(NetOffice.PowerPointApi.Application.GetActiveInstance(), NetOffice.PowerPointApi._Application).ActiveWindow
+            Wnd = NetOffice.PowerPointApi.Application.GetActiveInstance().ActiveWindow
             oSel = Wnd.Selection
             oShps = oSel.ShapeRange
 
