@@ -71,8 +71,7 @@ Public Class AddDeleteWatermarkWindow
 
         UsedShapesIsNullGrid.Visibility = Visibility.Hidden
         ' The PNG rendering that the copy places on the clipboard is used as the preview image.
-        Dim imageMemoryStream As Object = usedShapesCilpboard.GetData(ClipboardImageFormat)
-        Using imageStream As MemoryStream = CType(imageMemoryStream, MemoryStream)
+        Using imageStream As MemoryStream = CType(usedShapesCilpboard.GetData(ClipboardImageFormat), MemoryStream)
             ImageUsedShapes.Source = MemoryImageHandler.GetBitmapImageFormMemoryStream(imageStream)
         End Using
 

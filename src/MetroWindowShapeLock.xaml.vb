@@ -108,8 +108,7 @@ Public Class ShapeLockWindow
                 mSlideId = mSlide.SlideID
                 mSlideTempFile = Path.Combine(ThisAddIn.TempFolder, "Slide" & GetRandomThings.GetRandomFileNameWithoutExtension & ".pptx")
                 Using FI = File.Create(mSlideTempFile)
-                    Dim slideData As Object = ClipboardManager.CopySlide(selSlide)
-                    Using MS = DirectCast(slideData, MemoryStream)
+                    Using MS = DirectCast(ClipboardManager.CopySlide(selSlide), MemoryStream)
                         Dim thumbBytes() As Byte = MS.ToArray
                         FI.Write(thumbBytes, 0, thumbBytes.Length)
                     End Using
