@@ -111,7 +111,7 @@ Public Class OnekeyLibraryWindow
     End Sub
 
     Private Async Sub ButtonOK_Click(sender As Object, e As RoutedEventArgs) Handles ButtonApply.Click
-        CheckBoxBirdSlideAndWhitespacerClick(sender, e)
+        ApplyUniformToSlides(sender, e)
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As RoutedEventArgs) Handles ButtonExit.Click
@@ -122,7 +122,7 @@ Public Class OnekeyLibraryWindow
 
     Private Sub nongroup(ByRef Shp As Shape)
         With Shp
-            Select Case CType(.Type, MsoShapeType)
+            Select Case .Type
                 Case MsoShapeType.msoTable
                     For Each Ro As NetOffice.PowerPointApi.Row In .Table.Rows
                         For Each Ce As NetOffice.PowerPointApi.Cell In Ro.Cells
@@ -130,8 +130,8 @@ Public Class OnekeyLibraryWindow
                         Next
                     Next
                 Case MsoShapeType.msoSmartArt
-                    For Each sana As NetOffice.OfficeApi.SmartArtNode In .SmartArt.AllNodes
-                        ApplyUniform(sana.TextFrame2)
+                    For Each node As NetOffice.OfficeApi.SmartArtNode In .SmartArt.AllNodes
+                        ApplyUniform(node.TextFrame2)
                     Next
                 Case MsoShapeType.msoChart
                     ApplyUniform(Shp.Chart.ChartArea.Format.TextFrame2)

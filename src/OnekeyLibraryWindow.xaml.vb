@@ -6,12 +6,11 @@ Imports NetOffice.OfficeApi.Enums
 Partial Public Class OnekeyLibraryWindow
   Inherits MetroWindow
 
-  Private Async Sub CheckBoxBirdSlideAndWhitespacerClick(sender As Object, e As RoutedEventArgs)
+  Private Async Sub ApplyUniformToSlides(sender As Object, e As RoutedEventArgs)
     Dim SlideRange = SlidesSelector.GetSlideRange(App.ActiveWindow)
     ' With no selection, return before any dialog opens.
     If SlideRange Is Nothing Then Return
-    Dim cpdc As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextSetting)
-    Dim ProgressDialog As ProgressDialogController = cpdc
+    Dim ProgressDialog As ProgressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.TextSetting)
     Await Task.Delay(30)
     Dim SlidesCount As Integer = SlideRange.Count
     ' The font theme is set once on the master, and only from the first tab.
