@@ -16,7 +16,6 @@ Public Class JoinImages
             Dim count = fileNameList.Count
             ' A missing or empty export list writes no file.
             If count <= 0 Then Return
-            Dim fileName As String = exportFileName
             ' Only R, G and B are copied, so the background is always opaque.
             Dim bgColor As Color = Color.FromArgb(.Background.Color.R, .Background.Color.G, .Background.Color.B)
             ' CInt rounds half to even, so a margin of 2.5 becomes 2.
@@ -44,7 +43,7 @@ Public Class JoinImages
             Dim imgOriginWidth As Integer = imgList(0).Width
             Dim imgTotalX As Integer
             Dim imgTotalY As Integer
-            Dim model As Single
+            Dim scale As Single
             Dim imgWidth, imgHeight As Integer
             ' With a header or footer, the grid is scaled so one row spans FullWidth. The header
             ' and footer keep their original size.
@@ -53,9 +52,9 @@ Public Class JoinImages
                 ' HorizontalCount must be at least 1 here. Example: FullWidth 1280, inner 2 and
                 ' countX 2 give (1280 + 2) / 2 - 2 = 639.
                 imgWidth = CInt((fullWidth + innerMargin) / countX - innerMargin)
-                model = imgWidth / imgOriginWidth
+                scale = imgWidth / imgOriginWidth
                 ' Example: a 1280 x 720 image scaled by 639 / 1280 gets a height of 359.
-                imgHeight = imgOriginHeight * model
+                imgHeight = imgOriginHeight * scale
                 ' CInt(True) is -1, so the negated sum counts the header and footer rows, capped
                 ' at the image count. Example: both on, countY 3, 720-high originals, cells 359,
                 ' margins 2: 722 * 2 + 3 * 361 + 4 + 2 = 2533.
@@ -123,7 +122,7 @@ Public Class JoinImages
                             marginTopLoop += (innerMargin + imgHeight)
                         Next
 
-                        ImageHandler.EncoderJpegImage(imageTotal, fileName, 100)
+                        ImageHandler.EncoderJpegImage(imageTotal, exportFileName, 100)
 
                     End Using
                 End Using

@@ -4,23 +4,23 @@ Imports MahApps.Metro.Controls.Dialogs
 Partial Public Class JoinImagesWindow
     Inherits MetroWindow
 
-    Private Async Sub JoinImages_ContentRendered(sender As Object, e As EventArgs)
+    Private Async Sub SaveJoinedImage(sender As Object, e As EventArgs)
         controller = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.MetroWindowJoinImagesProcessSaving, False)
         ' The delay lets the progress dialog draw before the blocking save dialog opens.
         Await Task.Delay(100)
 
-        Dim s As New System.Windows.Forms.SaveFileDialog
+        Dim saveDialog As New System.Windows.Forms.SaveFileDialog
 
-        With s
+        With saveDialog
             .Filter = My.Resources.MetroWindowJoinImagesSaveFilter
             .Title = My.Resources.TextSaveAs
             .FileName = IO.Path.GetFileNameWithoutExtension(Pres.Name)
             .InitialDirectory = IO.Path.GetDirectoryName(Pres.FullName)
         End With
 
-        If s.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+        If saveDialog.ShowDialog = System.Windows.Forms.DialogResult.OK Then
             Try
-                Dim filepath As String = s.FileName
+                Dim filepath As String = saveDialog.FileName
                 PreviewHandler.SaveFile(filepath)
 
                 ' On success the window closes, and the progress dialog is not closed

@@ -56,7 +56,7 @@ Partial Public Class JoinImagesWindow
     End Sub
 
     Private Async Sub ButtonSave_Click(sender As Object, e As RoutedEventArgs) Handles ButtonSave.Click
-        JoinImages_ContentRendered(sender, e)
+        SaveJoinedImage(sender, e)
     End Sub
 
     Private Sub ButtonExit_Click(sender As Object, e As RoutedEventArgs) Handles ButtonExit1.Click, ButtonExit2.Click
