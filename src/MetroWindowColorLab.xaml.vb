@@ -262,7 +262,7 @@ Partial Public Class ColorLabWindow
         Try
             ' Only the first selected slide is used. Any failure, such as no slide selection, is
             ' swallowed and no editor opens.
-            ColorTheme = DirectCast(App.ActiveWindow.Selection.SlideRange(1), Slide).ThemeColorScheme
+            ColorTheme = App.ActiveWindow.Selection.SlideRange(1).ThemeColorScheme
             CreateNewColorThemeFromThemeColorScheme(ColorTheme)
         Catch ex As Exception
         End Try
@@ -271,7 +271,7 @@ Partial Public Class ColorLabWindow
     Private Sub CreateNewColorThemeFromMaster()
         Dim ColorTheme As ThemeColorScheme
         Try
-            ColorTheme = DirectCast(DirectCast(App.ActivePresentation, Presentation).SlideMaster.Theme.ThemeColorScheme, ThemeColorScheme)
+            ColorTheme = App.ActivePresentation.SlideMaster.Theme.ThemeColorScheme
             CreateNewColorThemeFromThemeColorScheme(ColorTheme)
         Catch ex As Exception
         End Try
@@ -281,7 +281,7 @@ Partial Public Class ColorLabWindow
         CurrentOriginColorSchemes = PowerPointColorSchemes.FromColorTheme(ColorTheme)
         ' The presentation's name becomes the scheme name. Save later compares the edited name
         ' against it.
-        CurrentOriginColorSchemes.Name = DirectCast(App.ActivePresentation, Presentation).Name
+        CurrentOriginColorSchemes.Name = App.ActivePresentation.Name
         OpenFlyoutEditColorTheme()
     End Sub
 #End Region
@@ -320,7 +320,7 @@ Partial Public Class ColorLabWindow
         ProgressDialogController = Await DialogCoordinator.Instance.ShowProgressAsync(Me, "正在应用预设的颜色主题", "正在将预设的颜色主题应用到幻灯片上")
 
         ' Range() with no argument covers every slide in the presentation.
-        ApplySlidesColorScheme(DirectCast(App.ActivePresentation, Presentation).Slides.Range, If(ColorScheme Is Nothing, CurrentEditColorScheme, ColorScheme))
+        ApplySlidesColorScheme(App.ActivePresentation.Slides.Range, If(ColorScheme Is Nothing, CurrentEditColorScheme, ColorScheme))
 
         ProgressDialogController.SetMessage("从 Web 下载颜色主题库")
 

@@ -39,8 +39,8 @@ Partial Public Class ColorLabWindow
 
         ' Any failure skips the confirmation and is reported instead.
         Try
-            Dim oPpt As _Presentation = CType(Me.App, _Application).ActivePresentation
-            ApplySlidesColorScheme(CType(Me.App, _Application).ActiveWindow.Selection.SlideRange, selItem)
+            Dim oPpt As _Presentation = Me.App.ActivePresentation
+            ApplySlidesColorScheme(Me.App.ActiveWindow.Selection.SlideRange, selItem)
             Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", String.Format(My.Resources.MetroWindowColorLabApplyDone, selItem.Name), MessageDialogStyle.Affirmative, Settings)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Information, "Fenvolix Tools")
@@ -57,7 +57,7 @@ Partial Public Class ColorLabWindow
         Dim Settings = New MetroDialogSettings() With {.AffirmativeButtonText = My.Resources.TextAffirmative}
 
         Try
-            Dim oPpt As _Presentation = CType(Me.App, _Application).ActivePresentation
+            Dim oPpt As _Presentation = Me.App.ActivePresentation
             ' The theme is updated before the slides; a failure in either step skips the
             ' confirmation and is reported instead.
             ApplyThemeColorScheme(oPpt.SlideMaster.Theme.ThemeColorScheme, SelectedScheme)
