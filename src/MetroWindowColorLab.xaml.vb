@@ -634,10 +634,9 @@ Partial Public Class ColorLabWindow
     ''' the output.
     ''' </summary>
     Private Sub ButtonExportJson_Click(sender As Object, e As RoutedEventArgs) Handles ButtonExportJson.Click
-        Dim jsonSetting As Newtonsoft.Json.JsonSerializerSettings = New Newtonsoft.Json.JsonSerializerSettings() With {
+        Dim settings As JsonSerializerSettings = New Newtonsoft.Json.JsonSerializerSettings() With {
                 .TypeNameHandling = TypeNameHandling.All
         }
-        Dim settings As JsonSerializerSettings = jsonSetting
 
         Clipboard.SetText(JsonConvert.SerializeObject(ColorSchemesCollection))
     End Sub
