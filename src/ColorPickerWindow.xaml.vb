@@ -47,15 +47,15 @@ Public Class ColorPickerWindow
     End Sub
 
     Private Sub ButtonApply_Click(sender As Object, e As RoutedEventArgs) Handles ButtonFill.Click, ButtonLine.Click, ButtonText.Click
-        Dim office As Integer = RGB.FromColor(PickedColor).ToLong()
+        Dim officeColor As Integer = RGB.FromColor(PickedColor).ToLong()
         Try
             For Each s As Shape In NetOffice.PowerPointApi.Application.GetActiveInstance().ActiveWindow.Selection.ShapeRange
                 If sender Is ButtonFill Then
-                    s.Fill.ForeColor.RGB = office
+                    s.Fill.ForeColor.RGB = officeColor
                 ElseIf sender Is ButtonLine Then
-                    s.Line.ForeColor.RGB = office
+                    s.Line.ForeColor.RGB = officeColor
                 ElseIf s.HasTextFrame Then
-                    s.TextFrame.TextRange.Font.Color.RGB = office
+                    s.TextFrame.TextRange.Font.Color.RGB = officeColor
                 End If
             Next
         Catch ex As Exception

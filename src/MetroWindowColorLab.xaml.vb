@@ -219,9 +219,9 @@ Partial Public Class ColorLabWindow
     ''' The string must name a public property of PowerPointColorSchemes. Clearing first keeps a
     ''' single sort key. Ascending order puts the oldest first for CreationTime.
     ''' </summary>
-    Private Sub SortListBoxColorSchemesByWhat(SortDescription As String)
+    Private Sub SortListBoxColorSchemesByWhat(PropertyName As String)
         ClearListBoxColorSchemesSort()
-        ColorSchemesView.SortDescriptions.Add(New SortDescription(SortDescription, ListSortDirection.Ascending))
+        ColorSchemesView.SortDescriptions.Add(New SortDescription(PropertyName, ListSortDirection.Ascending))
         If ListBoxColorSchemes.Items.Count > 0 Then
             ListBoxColorSchemes.SelectedIndex = 0
             ListBoxColorSchemes.ScrollIntoView(ListBoxColorSchemes.SelectedItem)
@@ -328,9 +328,9 @@ Partial Public Class ColorLabWindow
 
     End Sub
 
-    Private Sub ApplySlidesColorScheme(slides As NetOffice.PowerPointApi.SlideRange, colorSchemeTiles As PowerPointColorSchemes)
+    Private Sub ApplySlidesColorScheme(slides As NetOffice.PowerPointApi.SlideRange, colorScheme As PowerPointColorSchemes)
         For Each Slide As Slide In slides
-            ApplyThemeColorScheme(Slide.ThemeColorScheme, colorSchemeTiles)
+            ApplyThemeColorScheme(Slide.ThemeColorScheme, colorScheme)
         Next
     End Sub
 
