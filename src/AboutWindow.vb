@@ -19,7 +19,7 @@ Partial Public Class AboutWindow
         Catch ex As Exception
         End Try
 
-        Dim needNewVersion As Exception
+        Dim updateError As Exception
         progressDialogController = Await DialogManager.ShowProgressAsync(Me, "Fenvolix Tools", My.Resources.MetroWindowAboutUpdateCheckingUpdate)
         Await Task.Delay(100)
         Try
@@ -27,12 +27,12 @@ Partial Public Class AboutWindow
             ThisAddIn.NeedUpdate = ThisAddIn.IsNewVersion(ThisAddIn.Update)
             GenerateUpdateStatus()
         Catch ex2 As Exception
-            needNewVersion = ex2
+            updateError = ex2
         End Try
         Await progressDialogController.CloseAsync
 
-        If needNewVersion IsNot Nothing Then
-            Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", needNewVersion.Message)
+        If updateError IsNot Nothing Then
+            Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", updateError.Message)
         End If
     End Sub
 

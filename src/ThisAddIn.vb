@@ -748,7 +748,7 @@ Public Class ThisAddIn
             End If
             ' Counts every custom layout in every design, used or not. For example, designs with
             ' 11 and 3 layouts give 14.
-            layoutCount = activePres.Designs.Aggregate(layoutCount, Function(current, dsg) current + dsg.SlideMaster.CustomLayouts.Count)
+            layoutCount = activePres.Designs.Aggregate(layoutCount, Function(current, design) current + design.SlideMaster.CustomLayouts.Count)
             result = MsgBox(String.Format(My.Resources.RibbonButtonDeleteUnusedLayoutScan, layoutCount), MsgBoxStyle.YesNo Or MsgBoxStyle.Question, APP_NAME)
             If result = MsgBoxResult.Yes Then
                 ' Deletes every layout it can. A layout whose deletion fails, such as one still
@@ -1562,7 +1562,7 @@ Public Class ThisAddIn
     ''' </summary>
     Public Function ShowOwnedWindow(Of T As {New, MetroWindow})() As Object
         Dim w As T = Activator.CreateInstance(Of T)()
-        Dim wih As New WindowInteropHelper(w)
+        Dim interopHelper As New WindowInteropHelper(w)
 #Region "Win API"
         Dim winHwnd As IntPtr
         Select Case AppVersionValue
@@ -1576,7 +1576,7 @@ Public Class ThisAddIn
                 winHwnd = FindWindow("PPTFrameClass", vbNullString)
         End Select
 #End Region
-        wih.Owner = winHwnd
+        interopHelper.Owner = winHwnd
         Return w
     End Function
 

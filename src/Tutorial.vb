@@ -37,8 +37,8 @@ Public Class Tutorial
     Public Property price As String
     Public Shared Function From(imageFilePath As String, id As Integer, title As String, category As TutorialType,
                                 desc As String, url As String, cost As CostType, coupon As String, price As String) As Tutorial
-        Dim tt As New Tutorial
-        With tt
+        Dim tutorial As New Tutorial
+        With tutorial
             .id = id
             ' The image file is read here, so a missing or unreadable file throws before any
             ' tutorial is built.
@@ -53,6 +53,6 @@ Public Class Tutorial
             .coupon = coupon
             .price = price
         End With
-        Return tt
+        Return tutorial
     End Function
 End Class

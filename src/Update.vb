@@ -16,8 +16,8 @@ Public Class Update
         ' The serializer reads straight from the stream instead of loading the whole file into a
         ' string first.
         Using sr As StreamReader = File.OpenText(JsonFilePath)
-            Dim jsonser = New JsonSerializer
-            Return CType(jsonser.Deserialize(sr, GetType(Update)), Update)
+            Dim serializer = New JsonSerializer
+            Return CType(serializer.Deserialize(sr, GetType(Update)), Update)
         End Using
     End Function
 
