@@ -81,10 +81,8 @@ Public Class AboutWindow
 
             txtUrl.Text = lstItemLicense.Tag
 
-            Dim lstIS As ListBoxItem = DirectCast(ListLicenses.SelectedItem, ListBoxItem)
-
             '调用隐藏MyResource.Designer.vb 中定义的属性，然后获取指定资源名称的值
-            txtLicenses.Text = My.Resources.Resources.ResourceManager.GetString(lstIS.Name)
+            txtLicenses.Text = My.Resources.Resources.ResourceManager.GetString(lstItemLicense.Name)
 
             txtLicenses.ScrollToHome()
         Catch ex As Exception

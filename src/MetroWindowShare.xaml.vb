@@ -60,7 +60,7 @@ Public Class ShareWindow
         ' Redraws until the index differs from the one shown, so each click changes the text; the
         ' draw must be able to yield at least two indexes.
         Do
-            NewIndex = CInt(GetRandomThings.GetRandomIntegerBetween(0, SharedTexts.Count))
+            NewIndex = GetRandomThings.GetRandomIntegerBetween(0, SharedTexts.Count)
         Loop Until NewIndex <> SharedStringIndex
 
         SharedStringIndex = NewIndex

@@ -1389,8 +1389,7 @@ Public Class ThisAddIn
         ' An empty Tag is ignored. Otherwise the Tag is stored as a culture name and read back by
         ' GetCultureInfo, where new CultureInfo rejects names it does not know.
         If (Len(Tag) > 0) Then
-            Dim cultureTag As String = Tag
-            SaveSetting(APP_SECTION, APP_SECTION, "CultureInfo", cultureTag)
+            SaveSetting(APP_SECTION, APP_SECTION, "CultureInfo", Tag)
             RefreshUILanguage()
         End If
     End Sub
