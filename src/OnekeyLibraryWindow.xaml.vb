@@ -33,8 +33,8 @@ Partial Public Class OnekeyLibraryWindow
       Await Task.Delay(30)
     Next
     Await ProgressDialog.CloseAsync()
-    Dim mds As New MetroDialogSettings
-    mds.AffirmativeButtonText = My.Resources.TextAffirmative
-    Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", My.Resources.TextDone, MessageDialogStyle.Affirmative, mds)
+    Dim dialogSettings As New MetroDialogSettings
+    dialogSettings.AffirmativeButtonText = My.Resources.TextAffirmative
+    Await DialogManager.ShowMessageAsync(Me, "Fenvolix Tools", My.Resources.TextDone, MessageDialogStyle.Affirmative, dialogSettings)
   End Sub
 End Class
