@@ -8,7 +8,7 @@ Imports System.Windows.Media.Animation
 Partial Public Class AboutWindow
     Inherits MahApps.Metro.Controls.MetroWindow
 
-    Private Async Sub AboutPaneControl_Loaded(sender As Object, e As RoutedEventArgs)
+    Private Async Sub RunUpdateCheck(sender As Object, e As RoutedEventArgs)
         Try
             If File.Exists(ThisAddIn.TempUpdateJson) Then
                 File.Delete(ThisAddIn.TempUpdateJson)

@@ -136,7 +136,7 @@ Public Class AboutWindow
 
     Private Sub CheckUpdate()
 
-        AboutPaneControl_Loaded(Me, New RoutedEventArgs)
+        RunUpdateCheck(Me, New RoutedEventArgs)
 
     End Sub
 
